@@ -1,0 +1,6 @@
+Module Main
+
+    Public Sub Main()
+
+    End Sub
+End Module

@@ -1,0 +1,5 @@
+Partial Public Class TicketControl
+    Inherits System.Windows.Forms.UserControl
+
+
+End Class
