@@ -27,8 +27,8 @@ Public Class OldComboBox
     Private Sub ComboBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 
         If bAutoComplete = True Then
-            Dim box As ComboBox
-            box = CType(sender, ComboBox)
+            Dim box As System.Windows.Forms.ComboBox
+            box = CType(sender, System.Windows.Forms.ComboBox)
             ' Backspace passes through untouched so deleting text is not immediately re-completed.
             If Not (e.KeyChar.Equals(ControlChars.Back)) Then
                 SearchItems(box, e)
@@ -77,7 +77,7 @@ Public Class OldComboBox
 
     End Sub
 
-    Private Sub SearchItems(ByVal cmb As ComboBox, ByRef e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub SearchItems(ByVal cmb As System.Windows.Forms.ComboBox, ByRef e As System.Windows.Forms.KeyPressEventArgs)
 
         Dim startPosition As Integer = cmb.SelectionStart
         Dim selLength As Integer = cmb.SelectionLength

@@ -107,7 +107,7 @@ Public Class SubPanel
         newDateTime.Location = New Point(labelWidth + 24, nextY)
         newDateTime.Size = New Size(Me.Width - newDateTime.Left - 20, 16)
         ' The string is read as a date by the picker, so it must be in a form it can parse.
-        newDateTime.Text = value
+        newDateTime.Value = CDate(value)
         newDateTime.Name = name
 
         newDateTime.Format = System.Windows.Forms.DateTimePickerFormat.Short

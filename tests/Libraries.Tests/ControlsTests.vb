@@ -33,6 +33,21 @@ Public Class ControlsTests
         Assert.Equal(9, cb.matchID)
     End Sub
 
+    Private Class TypingOldComboBox
+        Inherits OldComboBox
+        Public Sub Type(c As Char)
+            OnKeyPress(New System.Windows.Forms.KeyPressEventArgs(c))
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub OldComboBoxCompletesPrefix()
+        Dim cb As New TypingOldComboBox With {.AutoComplete = True}
+        cb.Items.Add(New ComplexItem("Gravel", 3, Nothing))
+        cb.Type("g"c)
+        Assert.Equal("Gravel", cb.Text)
+    End Sub
+
     <Fact>
     Public Sub AutoFillTextBoxFindsFirstPrefixMatch()
         Dim dt As New DataTable
