@@ -102,6 +102,7 @@ Public Class frmMain
         If Not Connection Is Nothing AndAlso Connection.State = ConnectionState.Open Then
             Connection.Close()
         End If
+        oIcon.Dispose()
 
         End
     End Sub

@@ -48,6 +48,7 @@ Partial Public Class frmMSDETools
         ' No blank outside quotes means no argument was given. End stops the process at once.
         If Pos = arg.Length Then
             Me.log.WriteLine("No parameters found.  Exiting")
+            Me.log.Close()
             End
         Else
             ' Drops the path and the one separating blank. Everything after it, including

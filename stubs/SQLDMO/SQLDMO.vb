@@ -59,7 +59,7 @@ Public Class SQLServer
             dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
             If dir Is Nothing Then Throw New Exception("[SQL-DMO]stubs/SqlServer/start not found")
         Loop
-        Dim p As Process = Process.Start(New ProcessStartInfo("/bin/sh", Path.Combine(dir, "stubs/SqlServer/start") & " " & args) With {.UseShellExecute = False})
+        Dim p As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(dir, "stubs/SqlServer/start") & """ " & args) With {.UseShellExecute = False})
         p.WaitForExit()
     End Sub
 End Class
