@@ -48,12 +48,15 @@ Module Program
             ";InstanceName;LORRAVO;IsClustered;No;Version;9.00.1399.06;tcp;" & Port & ";;")
         Dim reply = {CByte(5), CByte(answer.Length And 255), CByte(answer.Length >> 8)}.Concat(answer).ToArray()
         Do
-            Dim from As IPEndPoint = Nothing
-            Dim q = u.Receive(from)
-            If q.Length > 0 AndAlso (q(0) = 2 OrElse q(0) = 3 OrElse
-                (q(0) = 4 AndAlso Encoding.ASCII.GetString(q, 1, q.Length - 1).TrimEnd(Chr(0)).ToUpperInvariant() = "LORRAVO")) Then
-                u.Send(reply, reply.Length, from)
-            End If
+            Try
+                Dim from As IPEndPoint = Nothing
+                Dim q = u.Receive(from)
+                If q.Length > 0 AndAlso (q(0) = 2 OrElse q(0) = 3 OrElse
+                    (q(0) = 4 AndAlso Encoding.ASCII.GetString(q, 1, q.Length - 1).TrimEnd(Chr(0)).ToUpperInvariant() = "LORRAVO")) Then
+                    u.Send(reply, reply.Length, from)
+                End If
+            Catch ex As SocketException  ' a client gone before the answer
+            End Try
         Loop
     End Sub
 
@@ -66,27 +69,20 @@ Module Program
         Dim p As New ProcessStartInfo(tool, "-h127.0.0.1 -u" & MyUser & " -p" & MyPassword & " " & args) With {
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Using pr = Process.Start(p)
-            Dim outTask = If(stdoutFile Is Nothing, pr.StandardOutput.ReadToEndAsync(), Nothing)
-            If stdoutFile IsNot Nothing Then
-                Dim copy = New Thread(Sub()
-                                          Using f = File.Create(stdoutFile) : pr.StandardOutput.BaseStream.CopyTo(f) : End Using
-                                      End Sub)
-                copy.Start()
-                WriteInput(pr, stdinFile)
-                copy.Join()
-            Else
-                WriteInput(pr, stdinFile)
+            Dim copy = New Thread(Sub()
+                                      Using f = If(stdoutFile Is Nothing, Stream.Null, File.Create(stdoutFile))
+                                          pr.StandardOutput.BaseStream.CopyTo(f)
+                                      End Using
+                                  End Sub)
+            copy.Start()
+            If stdinFile IsNot Nothing Then
+                Using f = File.OpenRead(stdinFile) : f.CopyTo(pr.StandardInput.BaseStream) : End Using
             End If
+            pr.StandardInput.Close()
             Dim err = pr.StandardError.ReadToEnd()
+            copy.Join()
             pr.WaitForExit()
             If pr.ExitCode <> 0 Then Throw New Exception(tool & ": " & err.Trim())
         End Using
-    End Sub
-
-    Private Sub WriteInput(pr As Process, stdinFile As String)
-        If stdinFile IsNot Nothing Then
-            Using f = File.OpenRead(stdinFile) : f.CopyTo(pr.StandardInput.BaseStream) : End Using
-        End If
-        pr.StandardInput.Close()
     End Sub
 End Module

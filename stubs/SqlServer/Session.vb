@@ -47,12 +47,13 @@ Partial Public Class Session
 
     Function ReadMessage(ByRef type As Integer, ByRef status As Integer) As Byte()
         Dim m As New MemoryStream
+        status = 0
         Do
             Dim h = ReadBytes(8)
             If h Is Nothing Then Return Nothing
-            type = h(0) : status = h(1)
+            type = h(0) : status = status Or h(1)
             m.Write(ReadBytes((h(2) * 256 + h(3)) - 8), 0, (h(2) * 256 + h(3)) - 8)
-            If (status And 1) <> 0 Then Return m.ToArray()
+            If (h(1) And 1) <> 0 Then Return m.ToArray()
         Loop
     End Function
 
@@ -256,7 +257,7 @@ Partial Public Class Session
     Sub ErrorToken(ex As Exception, number As Integer)
         Dim msg = ex.Message, server = Environment.MachineName & "\LORRAVO"
         If TypeOf ex Is MySqlException Then number = CType(ex, MySqlException).Number
-        Log("spid " & Spid & " error: " & ex.ToString())
+        Log("spid " & Spid & " error: " & If(TypeOf ex Is MySqlException, msg, ex.ToString()))
         w.Write(CByte(&HAA)) : w.Write(CShort(4 + 1 + 1 + 2 + msg.Length * 2 + 1 + server.Length * 2 + 1 + 4))
         w.Write(number) : w.Write(CByte(1)) : w.Write(CByte(16))
         w.Write(CShort(msg.Length)) : w.Write(Encoding.Unicode.GetBytes(msg)) : BVarChar(server) : BVarChar("") : w.Write(1)
@@ -336,8 +337,8 @@ Partial Public Class Session
         Dim kinds(n - 1) As String
         w.Write(CByte(&H81)) : w.Write(CShort(n))
         For i = 0 To n - 1
-            Dim sc = schema.Rows(i)("NumericScale")
-            kinds(i) = Kind(r.GetFieldType(i), rows.Select(Function(x) x(i)), If(TypeOf sc Is DBNull, 4, CInt(sc)))
+            Dim sc = schema.Rows(i)("NumericScale"), col = i
+            kinds(i) = Kind(r.GetFieldType(i), rows.Select(Function(x) x(col)), If(TypeOf sc Is DBNull, 4, CInt(sc)))
             w.Write(0) : w.Write(CShort(1)) : TypeInfo(kinds(i)) : BVarChar(r.GetName(i))
         Next
         For Each row In rows

@@ -136,7 +136,8 @@ Partial Public Class Session
         End Using
         Dim vals As New Dictionary(Of String, Object), names As New List(Of String), outs As New List(Of Integer), given(ps.Count - 1) As Arg
         For k = 0 To ps.Count - 1
-            given(k) = args.FirstOrDefault(Function(x) String.Equals(x.Name, "@" & ps(k)(0), StringComparison.OrdinalIgnoreCase))
+            Dim pname = "@" & ps(k)(0)
+            given(k) = args.FirstOrDefault(Function(x) String.Equals(x.Name, pname, StringComparison.OrdinalIgnoreCase))
             If given(k) Is Nothing AndAlso k < args.Count AndAlso args(k).Name = "" Then given(k) = args(k)
             vals("@_a" & k) = If(given(k) Is Nothing, DBNull.Value, given(k).Value)
             If ps(k)(1) = "IN" Then
@@ -237,7 +238,7 @@ Partial Public Class Session
 
     ' Runs one statement; each result set goes back as a TDS result, a statement without one as its row count.
     Sub Query(sql As String, pars As Dictionary(Of String, Object), Optional reply As Boolean = True)
-        If sql <> "" Then Log("  -> " & sql)
+        Log("  -> " & sql)
         Using c As New MySqlCommand(sql, my)
             For Each kv In pars : c.Parameters.AddWithValue(kv.Key, kv.Value) : Next
             Using r = c.ExecuteReader()
