@@ -134,7 +134,7 @@ Public Class cInvoice
             ' VoidInvoice relies on to reverse credits.
             If amount > Me.InvoiceBalance Then Throw New Exception("This amount will produce a negative invoice balance.")
             db.BeginTransaction()
-            c = New Customer(db, Me.Company_ID)
+            c = New Customer(db, db.tblCustCollection.GetByPrimaryKey(Me.Company_ID))
             ' Applying a credit lowers the customer's available credit by the same amount.
             c.AddCredit(-1 * amount)
             Dim ip As New tblInvPaymentRow
@@ -180,7 +180,7 @@ Public Class cInvoice
             If amount > Me.InvoiceBalance Then Throw New Exception("This amount will produce a negative invoice balance.")
             db.BeginTransaction()
             Dim ip As tblInvPaymentRow = db.tblInvPaymentCollection.GetByPrimaryKey(InvPaymentID)
-            c = New Customer(db, ip.CustomerID)
+            c = New Customer(db, db.tblCustCollection.GetByPrimaryKey(ip.CustomerID))
             ' A partial application splits the payment. With a 100 row and an amount of 60, the 40
             ' difference goes back to the customer's overpayment under the same check number, and
             ' the row is cut to 60.

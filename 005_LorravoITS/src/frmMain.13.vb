@@ -373,6 +373,7 @@ Partial Public Class frmMain
         StartBusy()
         Try
             Dim c As New SqlClient.SqlCommand("SELECT * FROM tblUsers WHERE Username=@Username;", cnTrucking)
+            c.Parameters.AddWithValue("@Username", tbStartUsername.Text)
 
             Dim dr As SqlClient.SqlDataReader = c.ExecuteReader()
             If dr.Read AndAlso dr("Password") & "" = tbStartPassword.Text Then
@@ -387,6 +388,7 @@ Partial Public Class frmMain
                 User.isLoggedIn = False
                 MsgBox("The username or password you have entered is incorrect.")
             End If
+            dr.Close()
         Catch ex As Exception
             User.isLoggedIn = False
             MsgBox("There was an error while attempting to contact the database.", MsgBoxStyle.Exclamation)

@@ -18,7 +18,6 @@ Partial Public Class frmMain
     ''' later change to the product version is not seen by an open form.
     ''' </summary>
     Private sVersion As String = Application.ProductVersion
-    Private timerUpdateLicense As New Timer
     Private isNewBid As Boolean = True
 
     ''' <summary>

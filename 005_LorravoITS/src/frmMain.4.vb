@@ -14,7 +14,7 @@ Imports WK = Lorravo.ITS.WeeklyKeys
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents timerUpdateLicense As System.Windows.Forms.Timer
+    Private WithEvents timerUpdateLicense As New System.Windows.Forms.Timer
 
 #Region "Load/Close Form"
 

@@ -121,7 +121,7 @@ Partial Public Class frmMain
         Dim panel As SubPanel
         Dim cntl As System.Windows.Forms.Control
 
-        panel = taskMain.AddPanel("New Bid")
+        panel = taskMain.AddPanel("New Bid", False)
         cntl = panel.AddLink("btnTaskNew", "Create a new bid (Ctrl+N)")
         AddHandler cntl.Click, AddressOf NewBid
 
@@ -135,7 +135,7 @@ Partial Public Class frmMain
         cntl = panel.AddButton("btnTaskSearch", "Search")
         AddHandler cntl.Click, AddressOf SearchForBids
 
-        panel = taskMain.AddPanel("Current Bid")
+        panel = taskMain.AddPanel("Current Bid", False)
         cntl = panel.AddLink("btnTaskSave", "Save current bid (Ctrl+S)")
         AddHandler cntl.Click, AddressOf SaveBid_Click
         ' The create-ticket link only exists once the bid has been saved or loaded;
@@ -376,7 +376,7 @@ Partial Public Class frmMain
             Dim panel As SubPanel
             Dim cntl As System.Windows.Forms.Control
 
-            panel = taskMain.AddPanel("")
+            panel = taskMain.AddPanel("", False)
             cntl = panel.AddLink("btnTaskGoBack", "<< Go back")
             AddHandler cntl.Click, AddressOf InitBidPanel
 
@@ -508,7 +508,7 @@ Partial Public Class frmMain
         Dim panel As SubPanel
         Dim cntl As System.Windows.Forms.Control
 
-        panel = taskMain.AddPanel("New Ticket")
+        panel = taskMain.AddPanel("New Ticket", False)
         cntl = panel.AddLink("btnTaskNew", "Create new ticket (Ctrl+Shift+N)")
         AddHandler cntl.Click, AddressOf NewTicketNoBid
         ' Creating a ticket from a bid is offered only while a ticket is open.
@@ -527,7 +527,7 @@ Partial Public Class frmMain
         AddHandler cntl.Click, AddressOf SearchForTickets
 
         If currentTicket IsNot Nothing Then
-            panel = taskMain.AddPanel("Current Ticket")
+            panel = taskMain.AddPanel("Current Ticket", False)
             cntl = panel.AddLink("btnTaskSave", "Save current ticket (Ctrl+S)")
             AddHandler cntl.Click, AddressOf SaveTicket
             cntl = panel.AddLink("btnTaskPrint", "Print current ticket (Ctrl+P)")

@@ -1,5 +1,5 @@
 ' Stands in for SQL-DMO (the COM library SQLDMO: SQLServer, SQLServerClass, Registry, SQLDMO_SVCSTATUS_TYPE),
-' only the members the install helper calls. It acts on the SQL Server stand-in: stubs/SqlServer/start starts it,
+' only the members the install helper and ITS.vb's DMO call. It acts on the SQL Server stand-in: stubs/SqlServer/start starts it,
 ' "stubs/SqlServer/start stop" stops it; the server counts as running while a sa login to it succeeds.
 
 Public Enum SQLDMO_SVCSTATUS_TYPE
@@ -14,6 +14,7 @@ End Class
 
 Public Class SQLServer
     Public ReadOnly Registry As New Registry
+    Public LoginSecure As Boolean
     Private server, login, password As String
     Private startedAt As Date = Date.MinValue
 

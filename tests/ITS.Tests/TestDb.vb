@@ -1,0 +1,22 @@
+' Runs against the SQL Server stand-in (stubs/SqlServer/start), on a database that sp_attach_db
+' makes from the schema script, under a fresh name each run; Common.Connection is left open on it.
+Module TestDb
+    Private ReadOnly DbName As String = "ITSTest" & Guid.NewGuid().ToString("N").Substring(0, 8)
+    Private attached As Boolean
+
+    Function Open() As Lorravo.ITS.ITSDB.ITSDB
+        Dim cn As New SqlConnection("data source=127.0.0.1\Lorravo;user id=sa;password=x")
+        cn.Open()
+        If Not attached Then
+            Dim attach As New SqlCommand("EXEC sp_attach_db @dbname = @name, @filename1 = @file1, @filename2 = @file2", cn)
+            attach.Parameters.AddWithValue("@name", DbName)
+            attach.Parameters.AddWithValue("@file1", DbName & "_data.mdf")
+            attach.Parameters.AddWithValue("@file2", DbName & "_log.ldf")
+            attach.ExecuteNonQuery()
+            attached = True
+        End If
+        Call New SqlCommand("use [" & DbName & "]", cn).ExecuteNonQuery()
+        Common.Connection = cn
+        Return New Lorravo.ITS.ITSDB.ITSDB(cn)
+    End Function
+End Module
