@@ -122,7 +122,13 @@ Public Class DataBinder
                             rad.Checked = CBool(s)
                         End If
                     Case Else
-                        ctrl.Text = s
+                        ' Mono's DateTimePicker.Text takes only its own display format, so a date goes in
+                        ' through Value.
+                        If TypeOf ctrl Is DateTimePicker Then
+                            DirectCast(ctrl, DateTimePicker).Value = CDate(dr.Item(key))
+                        Else
+                            ctrl.Text = s
+                        End If
                 End Select
             Catch ex As Exception
                 MsgBox("Error:" & ex.Message)

@@ -86,7 +86,12 @@ Public Class Common
 
     Public Shared Sub StartProcess(ByVal name As String)
         Dim proc As New Process
-        Process.Start(name)
+        Try
+            Process.Start(name)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono on Linux does not hand a document or link to the desktop's opener itself.
+            Process.Start("xdg-open", """" & name & """")
+        End Try
     End Sub
     ''' <summary>
     ''' This only asks each process to close its main window and does not wait or kill. A process
@@ -330,10 +335,10 @@ Public Class Database
                 serverInstance = "Lorravo"
                 databaseName = "ITS-Demo"
             Else
-                'Keys exists
-                serverIP = CType(regkey.GetValue("ServerIP"), String)
-                serverInstance = CType(regkey.GetValue("ServerInstance"), String)
-                databaseName = CType(regkey.GetValue("DatabaseName"), String)
+                'Keys exists (Preferences creates it empty on a first start, so a missing value takes its default)
+                serverIP = CType(regkey.GetValue("ServerIP", "127.0.0.1"), String)
+                serverInstance = CType(regkey.GetValue("ServerInstance", "Lorravo"), String)
+                databaseName = CType(regkey.GetValue("DatabaseName", "ITS-Demo"), String)
             End If
         Finally
             ' This runs even if reading the registry failed, so the key always ends up holding the

@@ -71,6 +71,7 @@ Partial Public Class JobDetailControl
 			' Add type of material selection drop down.
 			Dim cmd As New SqlCommand("SELECT * FROM tblMaterial;", Connection)
 			Dim reader As SqlDataReader = cmd.ExecuteReader
+			Dim match As Lorravo.Controls.ComplexItem = Nothing
 			While reader.Read()
 				Dim obj As New Lorravo.Controls.ComplexItem(reader("Material"), reader("Material_ID"), reader)
 				Dim index As Integer = cbType.Items.Add(obj)
@@ -78,9 +79,16 @@ Partial Public Class JobDetailControl
 				' UpdateSourceFromControl writes. If no row matches, nothing is selected. Text
 				' that is not numeric makes CDbl throw.
 				If (CDbl(item.Type) = obj.ID) Then
-					cbType.SelectedIndex = index
+					match = obj
 				End If
 			End While
+			' Picked once the list is full: Mono's sorted list does not move the selection when an item is
+			' inserted before it. The match ID, which IsValid writes back as Type, is set with it (no Leave
+			' happens here).
+			If match IsNot Nothing Then
+				cbType.SelectedItem = match
+				cbType.matchID = match.ID
+			End If
 			reader.Close()
 
 

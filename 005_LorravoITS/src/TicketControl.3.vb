@@ -260,13 +260,20 @@ Partial Public Class TicketControl
             Me.cbDriverName.Text = Me.driver.LastName & ", " & Me.driver.FirstName
             Me.tbDriverHours.Value = Me.ticket.PayrollHours
             Me.tbDriverHourlyRate.Value = Me.ticket.DriverHourlyRate
-            Me.tbDriverTruckingPercent.Value = Me.ticket.DriverTruckingPercent
+            ' The ticket stores the percent as a fraction (UpdateSourceFromControl divides by 100),
+            ' so it is shown as a whole percent again.
+            Me.tbDriverTruckingPercent.Value = Me.ticket.DriverTruckingPercent * 100
             Me.tbGrossDriverEarnings.Value = Me.ticket.DriverGross
 
             ' Must stay after the From and To text is set above, so MatchFound reflects this
             ' ticket's locations against the pit lists filled in Initialize.
             Me.cbFromIsPit.Checked = Me.cbFrom.MatchFound
             Me.cbToIsPit.Checked = Me.cbTo.MatchFound
+            ' Setting the text selects the item without a Leave, so each box's match ID (which the save
+            ' reads) is taken from its selected item here.
+            For Each cb As Lorravo.Controls.ComboBox In New Lorravo.Controls.ComboBox() {cbCustomerName, cbFrom, cbTo, cbMaterial, cbDriverName}
+                If cb.MatchFound Then cb.matchID = CType(cb.SelectedItem, Lorravo.Controls.ComplexItem).ID
+            Next
 
             ' The pay mode is derived from the stored rates. A rate of zero or less leaves its box
             ' unchecked, and both boxes end up checked when both rates are positive.

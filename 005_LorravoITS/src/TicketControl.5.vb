@@ -401,6 +401,9 @@ Partial Public Class TicketControl
                     Dim nNewIndex As Integer = cbCustomerName.Items.Add(cInsert)
                     ' Selecting the new item puts the just-added customer on the ticket.
                     cbCustomerName.SelectedIndex = nNewIndex
+                    ' The new item is selected without a Leave, so the match a Leave would report is set here.
+                    cbCustomerName.matchID = custNew.Company_ID
+                    customer = custNew
                 End If
 
             Else
@@ -449,6 +452,7 @@ Partial Public Class TicketControl
                     cbTo.Items.Add(cInsert)
                     Dim nNewIndex As Integer = cbFrom.Items.Add(cInsert)
                     cbFrom.SelectedIndex = nNewIndex
+                    cbFrom.matchID = pitNew.Pit_ID
                 End If
 
             Else
@@ -492,6 +496,7 @@ Partial Public Class TicketControl
                     cbFrom.Items.Add(cInsert)
                     Dim nNewIndex As Integer = cbTo.Items.Add(cInsert)
                     cbTo.SelectedIndex = nNewIndex
+                    cbTo.matchID = pitNew.Pit_ID
                 End If
 
             Else
@@ -520,6 +525,7 @@ Partial Public Class TicketControl
                 Dim cInsert As New ComplexItem(materialNew.Material, materialNew.Material_ID, materialNew)
                 Dim nNewIndex As Integer = cbMaterial.Items.Add(cInsert)
                 cbMaterial.SelectedIndex = nNewIndex
+                cbMaterial.matchID = materialNew.Material_ID
             Else
 
             End If
@@ -566,6 +572,8 @@ Partial Public Class TicketControl
                     Dim cInsert As New ComplexItem(d.LastName & ", " & d.FirstName, d.Driver_ID, d)
                     Dim nNewIndex As Integer = cbDriverName.Items.Add(cInsert)
                     cbDriverName.SelectedIndex = nNewIndex
+                    cbDriverName.matchID = d.Driver_ID
+                    driver = d
                 End If
 
             Else

@@ -13,7 +13,13 @@ Public Class Update
 
 	Public Shared Sub UpdateDatabase()
 		Try
-
+			' No schema changes are known, so an older database is brought up to this program's version by recording it.
+			If New Version(Database.databaseVersion) < New Version(Application.ProductVersion) Then
+				Dim c As New SqlClient.SqlCommand("UPDATE tblUpdate SET CurrentDatabaseVersion=@Version;", Common.Connection)
+				c.Parameters.AddWithValue("@Version", Application.ProductVersion)
+				c.ExecuteNonQuery()
+				Database.databaseVersion = Application.ProductVersion
+			End If
 		Catch ex As Exception
 			Throw New Exception("Exception in Update.UpdateDatabase", ex)
 		End Try

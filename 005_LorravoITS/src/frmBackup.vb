@@ -138,7 +138,24 @@ Public Class frmBackup
         pnlSchedule.Visible = True
     End Sub
 
-    Private Sub btnShowRestore_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles btnShowRestore.LinkClicked
+    ' The "Restore database" link shows the restore panel, listing this database's backup file (the one that Backup now and
+    ' the scheduled jobs write); btnRestore still asks for any backup file.
+    Private Sub btnShowRestorePanel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles btnShowRestore.LinkClicked
+        TreeListView1.Items.Clear()
+        Dim f As String = "C:\Program Files\Lorravo\Intelligent Trucking Solution\BACKUP\" & databaseName & ".BAK"
+        If IO.File.Exists(f) Then
+            Dim item As New TreeListViewItem(f)
+            item.SubItems.Add(IO.File.GetLastWriteTime(f).ToString())
+            TreeListView1.Items.Add(item)
+        End If
+        btnRestore.Enabled = ServerIsLocal()
+        lblCannotRestore.Visible = Not btnRestore.Enabled
+        pnlNewJob.Visible = False
+        pnlSchedule.Visible = False
+        pnlRestore.Visible = True
+    End Sub
+
+    Private Sub btnShowRestore_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         ' RESTORE FROM DISK opens the path on the database server's machine, so the file picked
         ' here must be reachable there.
         If ServerIsLocal() Then
@@ -381,11 +398,18 @@ Public Class frmBackup
     End Sub
 
     Private Sub miRestore_RestoreBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miRestore_RestoreBackup.Click
-
+        If TreeListView1.SelectedItems.Count = 0 OrElse Not btnRestore.Enabled Then Return
+        If MsgBox("Are you sure you would like to continue?  Restoring a database will write over all changes made since your last backup.  You will lose all data that has not been backed up.", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+            RestoreDatabase(databaseName, TreeListView1.SelectedItems(0).Text)
+        End If
     End Sub
 
     Private Sub miRestore_DeleteBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miRestore_DeleteBackup.Click
-
+        If TreeListView1.SelectedItems.Count = 0 Then Return
+        If MsgBox("Are you sure you would like to delete this backup?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+            IO.File.Delete(TreeListView1.SelectedItems(0).Text)
+            btnShowRestorePanel_LinkClicked(Nothing, Nothing)
+        End If
     End Sub
 
     Private Function GenerateJobScript(ByVal jobname As String, ByVal dbname As String, ByVal freq_type As Integer, ByVal freq_interval As Integer, ByVal freq_subday_type As Integer, ByVal freq_subday_interval As Integer, ByVal freq_relative_interval As Integer, ByVal freq_recurrence_factor As Integer, ByVal active_start_date As Integer, ByVal active_end_date As Integer, ByVal active_start_time As Integer, ByVal active_end_time As Integer) As String
@@ -573,7 +597,7 @@ Public Class frmBackup
 
         'start ITS Server
         Try
-            StartProcess(Application.StartupPath & "\ITS Server.exe")
+            StartProcess(IO.Path.Combine(Application.StartupPath, "ITS Server.exe"))
         Catch ex As Exception
             LogError(New Exception("Exception in RestoreDatabase while starting ITS Server.", ex))
             MsgBox("ITS will now be closed.  Please restart the application to resume.", MsgBoxStyle.Information)

@@ -507,7 +507,7 @@ Partial Public Class frmMain
         InitPitPanel(Nothing, Nothing)
         ccLocation.SelectedObject = Nothing
         Me.taskMain.Visible = True
-        Me.TabControl1.SelectedTab = Me.tpConfigPits
+        Me.tcConfigure.SelectedTab = Me.tpConfigPits
     End Sub
 
     Private Sub InitPitPanel(ByVal sender As Object, ByVal e As EventArgs)

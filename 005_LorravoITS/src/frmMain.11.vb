@@ -205,7 +205,7 @@ Partial Public Class frmMain
         Me.ccDriver.SelectedObject = Nothing
         Me.taskMain.Visible = True
 
-        Me.TabControl1.SelectedTab = Me.tpConfigDrivers
+        Me.tcConfigure.SelectedTab = Me.tpConfigDrivers
         Me.tbInvoiceInvoiceNumber.Focus()
     End Sub
 

@@ -523,13 +523,12 @@ Partial Public Class frmMain
 
             End If
 
+            Cursor.Current = cursOld
         Catch ex As System.Exception
             ' The original exception is kept as InnerException so the real cause can still be
             ' found.
             Throw New System.Exception("Exception while processing report", ex)
         End Try
-
-        Cursor.Current = currentCursor
     End Sub
 
     Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -709,6 +708,14 @@ Partial Public Class frmMain
                     .rbAccountingSoftwareQuickbooks.Checked = True
                 Case 2
                     .rbAccountingSoftwareQuickbooksIntegrated.Checked = True
+                Case 3
+                    .rbAccountingSoftwareCSV.Checked = True
+                Case 4
+                    .rbAccountingSoftwarePeachtree.Checked = True
+                Case 5
+                    .rbAccountingSoftwareMyOB.Checked = True
+                Case 6
+                    .rbAccountingSoftwareAccPak.Checked = True
                 Case Else
                     Throw New System.Exception("Account software checkbox not enabled for selection")
             End Select

@@ -26,6 +26,7 @@ Partial Public Class frmMain
             If Not dsConfig.tblConfig.Rows(0)("AccountingSoftware") = i Then
                 dsConfig.tblConfig.Rows(0)("AccountingSoftware") = i
             End If
+            prefs.AccountingSoftware = i
             daConfig.Update(dsConfig)
 
             'Update the current taxes.
@@ -76,7 +77,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Function AccountingSoftwareUsed() As AccountingSoftware
-        Dim i As AccountingSoftware
+        ' Until the Accounting page has been opened no button is checked: the saved choice counts.
+        Dim i As AccountingSoftware = If(rbAccountingSoftwareNone.Checked, 0, prefs.AccountingSoftware)
 
         If rbAccountingSoftwareAccPak.Checked Then
             i = AccountingSoftware.AccPak
@@ -120,7 +122,7 @@ Partial Public Class frmMain
                     ''''''''''''''''''''''''
                     'Quickbooks Export
                     '''''''''''''''''''''''
-                    fileName = System.Windows.Forms.Application.StartupPath & "\GLExport.IIF"
+                    fileName = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "GLExport.IIF")
                     OutFile = New IO.StreamWriter(fileName)
                     OutFile.WriteLine("!TRNS" & vbTab & "TRNSID" & vbTab & "TRNSTYPE" & vbTab & "DATE" & vbTab & "ACCNT" & vbTab & "AMOUNT" & vbTab & "NAME")
                     OutFile.WriteLine("!SPL" & vbTab & "SPLID" & vbTab & "TRNSTYPE" & vbTab & "DATE" & vbTab & "ACCNT" & vbTab & "AMOUNT" & vbTab & "NAME")
@@ -257,7 +259,7 @@ Partial Public Class frmMain
                         Throw New Exception("Exception while closing quickbooks.", ex)
                     End Try
                 Case AccountingSoftware.CSV
-                    fileName = System.Windows.Forms.Application.StartupPath & "\GLExport.CSV"
+                    fileName = IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "GLExport.CSV")
                     OutFile = New IO.StreamWriter(fileName)
                     OutFile.WriteLine("DATE,ACCNT,AMOUNT")
 
@@ -445,12 +447,12 @@ Partial Public Class frmMain
 
     Private Sub miHelp_Help_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miHelp_Help.Click
         Dim strFile As String = Application.StartupPath & "\ITS.hlp"
-        Process.Start(strFile)
+        StartProcess(strFile)
     End Sub
 
     Private Sub miHelpOnlineHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miHelpOnlineHelp.Click
         Dim strLink As String = "http://www.vendor.example/help/"
-        Process.Start(strLink)
+        StartProcess(strLink)
     End Sub
 
     Private Sub miTools_SetDB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miTools_SetDBIP.Click

@@ -89,7 +89,9 @@ Partial Public Class frmMain
         Catch ex As Exception
             Throw New Exception("Exception in frmmain_Closing", ex)
         Finally
-            ' Application.Exit runs even when the export or the save throws.
+            ' Application.Exit runs even when the export or the save throws. Under Mono it raises
+            ' Closing again, so this handler is taken off first or it calls itself without end.
+            RemoveHandler MyBase.Closing, AddressOf frmMain_Closing
             Application.Exit()
         End Try
     End Sub
@@ -269,7 +271,8 @@ Partial Public Class frmMain
             dsBidDetails = dsDetails
             currentBid = bidRow
             isNewBid = False
-            RefreshBidPanel()
+            ' The panel is rebuilt (as after a save) so the loaded bid gets its create-ticket link.
+            InitBidPanel(Nothing, Nothing)
             StopBusy()
             hasChanges = False
         Catch ex As Exception

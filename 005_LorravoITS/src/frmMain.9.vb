@@ -263,8 +263,8 @@ Partial Public Class frmMain
             If isTransaction Then
                 tr.Commit()
             End If
-            ' The return value counts tickets, not invoices.
-            InvoiceRun = ds.Tables(0).Rows.Count
+            ' The return value counts invoices: one per Company_ID-JobNum pair.
+            InvoiceRun = ds.Tables(0).DefaultView.ToTable(True, "Company_ID", "JobNum").Rows.Count
         Catch ex As Exception
             ' Only a transaction this function began is rolled back here. Log shows the last step
             ' reached before the failure.

@@ -92,6 +92,10 @@ Partial Public Class frmMain
         tbTicketBrokerRate = New Lorravo.Controls.TextBox : tbTicketMaterialTotal = New Lorravo.Controls.TextBox
         tbTicketTruckingTotal = New Lorravo.Controls.TextBox : tbTicketSubTotal = New Lorravo.Controls.TextBox
         tbTicketTax = New Lorravo.Controls.TextBox : tbTicketTotal = New Lorravo.Controls.TextBox
+        ' The money boxes hold amounts (Ticket_CalcValues adds their Values), so they are currency boxes.
+        For Each t As Lorravo.Controls.TextBox In New Lorravo.Controls.TextBox() {tbTicketDriverRate, tbTicketDriverGross, tbTicketBrokerRate, tbTicketMaterialTotal, tbTicketTruckingTotal, tbTicketSubTotal, tbTicketTax, tbTicketTotal}
+            t.IsCurrency = True
+        Next
         lvTicketsJob = Cols(New ListView, "Material", "Material rate", "Truck rate", "Driver rate", "OT rate", "Broker rate", "Miles")
         lblTicketCover = New Label With {.Text = "Start or find a ticket from the Ticket Menu.", .Dock = DockStyle.Fill}
         tpTickets = Page("Tickets")
@@ -143,6 +147,8 @@ Partial Public Class frmMain
         chkDaySheet = Make(Of CheckBox)("Day sheet") : chkDailyLogSheet = Make(Of CheckBox)("Daily log sheet")
         optAllTickets = Make(Of RadioButton)("All tickets") : optInvoicesOnly = Make(Of RadioButton)("Invoiced only")
         optAllTickets.Checked = True
+        Dim ticketChoice As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False} ' one container, so the two choices exclude each other
+        ticketChoice.Controls.AddRange({optAllTickets, optInvoicesOnly})
         chkMonthSheet = Make(Of CheckBox)("Month sheet") : chkWeeklyLogSheet = Make(Of CheckBox)("Weekly log sheet")
         chkDriversLogSheet = Make(Of CheckBox)("Drivers' log") : chkTruckUsage1 = Make(Of CheckBox)("Truck usage")
         chkPitUsage = Make(Of CheckBox)("Pit usage") : chkCustomerList = Make(Of CheckBox)("Customer list")
@@ -158,7 +164,7 @@ Partial Public Class frmMain
         AddHandler cmdPreview.Click, AddressOf cmdPreview_Click
         tpReports = Page("Reports")
         Lay(tpReports, "Date", dtpDate, Nothing, chkDaySheet, Nothing, chkDailyLogSheet,
-            "From", dtpStartDate, "To", dtpEndDate, Nothing, optAllTickets, Nothing, optInvoicesOnly,
+            "From", dtpStartDate, "To", dtpEndDate, Nothing, ticketChoice,
             Nothing, chkMonthSheet, Nothing, chkWeeklyLogSheet, Nothing, chkDriversLogSheet, Nothing, chkTruckUsage1, Nothing, chkPitUsage,
             Nothing, chkCustomerList, Nothing, chkBidSheet, Nothing, chkMaterialList, Nothing, chkDriverList, Nothing, chkPitList,
             Nothing, cbReportInvoicesByJob, Nothing, chkReportARAging, Nothing, chkReportARStatements,

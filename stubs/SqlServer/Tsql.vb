@@ -45,10 +45,10 @@ Partial Public Class Session
         End If
         m = Regex.Match(st, "^(BACKUP|RESTORE)\s+DATABASE\s+" & Name & "\s+(TO|FROM)\s+DISK\s*=\s*N?'((?:[^']|'')*)'", RX)
         If m.Success Then
-            ' The backup file is a mariadb-dump script; C:\x\y.BAK becomes /x/y.BAK (as Mono's MONO_IOMAP sees it).
-            Dim db2 = NameOf2(m, 2), f = Regex.Replace(m.Groups(5).Value.Replace("''", "'"), "^[A-Za-z]:", "").Replace("\"c, "/"c)
+            ' The backup file is a mariadb-dump script. Its path is taken as given, relative to this program's working folder,
+            ' as the program itself sees C:\x\y.BAK under Mono (a file of that name in its working folder).
+            Dim db2 = NameOf2(m, 2), f = m.Groups(5).Value.Replace("''", "'")
             If m.Groups(1).Value.ToUpper() = "BACKUP" Then
-                Directory.CreateDirectory(Path.GetDirectoryName(f))
                 RunTool("mariadb-dump", "--routines """ & db2 & """", Nothing, f)
             Else
                 If Not File.Exists(f) Then Throw New Exception("Cannot open backup device '" & f & "'.")
@@ -68,6 +68,8 @@ Partial Public Class Session
     Function Rewrite(sql As String) As String
         sql = Regex.Replace(sql, "(\[dbo\]|\bdbo)\s*\.", "", RX)                 ' [dbo].x, master.dbo.x
         sql = Regex.Replace(sql, "(\w|\])\.\.(\w|\[)", "$1.$2")                  ' master..x
+        ' ISNULL(x,'')='' keeps x's type in T-SQL (0='' is true for a number); IFNULL(0,'') would give '0'.
+        sql = Regex.Replace(sql, "\bISNULL\s*\(\s*([\w\.\[\]]+)\s*,\s*''\s*\)\s*=\s*''", "($1 IS NULL OR $1='')", RX)
         sql = Regex.Replace(sql, "\bISNULL\s*\(", "IFNULL(", RX)
         sql = Regex.Replace(sql, "\bdatediff\s*\(\s*(n|mi|minute)\s*,", "TIMESTAMPDIFF(MINUTE,", RX)
         sql = Regex.Replace(sql, "'(\d{1,2})[-/](\d{1,2})[-/](\d{4})'", "'$3-$1-$2'")  ' '01-01-2000', '12/15/2026'

@@ -38,6 +38,14 @@ Namespace System.Windows.Forms
             End Get
         End Property
 
+        ' Mono's ListView begins an edit on a click and ends it inside a nested message loop, which breaks
+        ' the context menu that click opens; so its own editing stays off and LabelEdit is only kept here.
+        Public Shadows Property LabelEdit As Boolean
+
+        Friend Sub AskBeforeLabelEdit(ByVal e As LabelEditEventArgs)
+            OnBeforeLabelEdit(e)
+        End Sub
+
         Protected Overrides Sub OnBeforeLabelEdit(ByVal e As LabelEditEventArgs)
             Dim a As New TreeListViewBeforeLabelEditEventArgs With {.Label = e.Label}
             RaiseEvent BeforeLabelEdit(Me, a)
@@ -66,6 +74,12 @@ Namespace System.Windows.Forms
         End Sub
 
         Public Sub Expand()
+        End Sub
+
+        ' Asks BeforeLabelEdit, as the real control does; every caller cancels, so no edit box is offered.
+        Public Shadows Sub BeginEdit()
+            Dim lv As TreeListView = CType(ListView, TreeListView)
+            If lv.LabelEdit Then lv.AskBeforeLabelEdit(New LabelEditEventArgs(Index))
         End Sub
     End Class
 

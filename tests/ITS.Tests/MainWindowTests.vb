@@ -1,7 +1,50 @@
+' The main window's start (issue 8) and the error report (issue 13), through frmMain's own load and Startup's handler.
 Public Class MainWindowTests
+    Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Private Shared Function Ctl(f As Object, name As String) As Object
+        Return GetType(frmMain).GetProperty(name, NP).GetValue(f, Nothing)
+    End Function
+
+    ' Closes the dialogs a step shows, as a user would.
+    Private Shared Function Closer() As Timer
+        Dim t As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Return t
+    End Function
+
+    ' Main_Load on a new, empty database (the registry names it, as Tools > Use would): connect, demo licence,
+    ' lookups, then the quick-ticket screen with the bid and ticket buttons hidden.
     <Fact>
-    Public Sub DatabaseOpens()
-        Dim db = TestDb.Open()
-        Assert.Equal(1, db.tblConfigCollection.GetAll().Length)
+    Public Sub MainWindowLoadsOnEmptyDatabase()
+        TestDb.Open()
+        Dim key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Lorravo\ITS")
+        Dim was = key.GetValue("DatabaseName")
+        key.SetValue("DatabaseName", Common.Connection.Database)
+        Dim f As New frmMain()
+        Try
+            f.Show()
+        Finally
+            If was Is Nothing Then key.DeleteValue("DatabaseName") Else key.SetValue("DatabaseName", was)
+        End Try
+        Assert.Same(Ctl(f, "tpQuickTicket"), Ctl(f, "TabControl1").SelectedTab)
+        Assert.False(Ctl(f, "tbMain").Buttons(0).Visible)
+        Assert.Equal("DEMO", frmMain.license.SerialNumber)
+        Assert.Equal(1, Ctl(f, "dsConfig").tblConfig.Rows.Count)
+        f.Hide()
+    End Sub
+
+    ' An exception in a screen reaches Startup.OnThreadException: C:\ITS.LOG gets the time, then the exception's text.
+    <Fact>
+    Public Sub ScreenErrorIsLogged()
+        Dim ex As New InvalidOperationException("w8 screen failed", New ArgumentException("w8 inner"))
+        Dim t = Closer()
+        Startup.OnThreadException(Nothing, New Threading.ThreadExceptionEventArgs(ex))
+        t.Dispose()
+        Dim lines = IO.File.ReadAllLines("C:\ITS.LOG")
+        Dim i = Array.LastIndexOf(lines, "w8 screen failed")
+        Assert.Equal({"Exception in program:", "----- Message -----"}, {lines(i - 2), lines(i - 1)})
+        Assert.InRange(Date.Parse(lines(i - 3).TrimEnd(":"c)), Now.AddMinutes(-1), Now)
+        Assert.Equal("w8 inner", lines(Array.IndexOf(lines, "----- Inner exception ------", i) + 2))
     End Sub
 End Class

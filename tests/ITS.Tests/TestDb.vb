@@ -1,5 +1,7 @@
 ' Runs against the SQL Server stand-in (stubs/SqlServer/start), on a database that sp_attach_db
 ' makes from the schema script, under a fresh name each run; Common.Connection is left open on it.
+' The test classes share Common.Connection, so they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 Module TestDb
     Private ReadOnly DbName As String = "ITSTest" & Guid.NewGuid().ToString("N").Substring(0, 8)
     Private attached As Boolean

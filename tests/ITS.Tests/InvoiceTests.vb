@@ -1,0 +1,112 @@
+' Invoices, payments and credits (issue 11) through frmMain.InvoiceRun, the payment dialogs and cInvoice.
+Public Class InvoiceTests
+    Private ReadOnly db As Lorravo.ITS.ITSDB.ITSDB = TestDb.Open()
+    Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    ' Calls a private method of one of the program's forms, as its button or menu would.
+    Private Shared Function Run(o As Object, name As String, ParamArray args() As Object) As Object
+        Return o.GetType().GetMethod(name, NP).Invoke(o, args)
+    End Function
+    Private Shared Function Ctl(o As Object, name As String) As Object
+        Return o.GetType().GetProperty(name, NP).GetValue(o, Nothing)
+    End Function
+
+    ' A customer with a bid and two un-invoiced tickets (110 and 55) before today, one more after it.
+    Private Function CustomerWithTickets(name As String) As tblCustRow
+        Dim c As New tblCustRow With {.Company = name, .LastInvoiceDate = Today, .AccountOpenedDate = Today}
+        db.tblCustCollection.Insert(c)
+        Dim b As New tblBidRow With {.Company_ID = c.Company_ID, .FromLocation = "w11 pit", .ToLocation = "w11 site", .BidDate = Today}
+        db.tblBidCollection.Insert(b)
+        For Each t As Decimal() In {New Decimal() {110, 60, 40, 6, 4, -2}, New Decimal() {55, 30, 25, 0, 0, -1}, New Decimal() {70, 40, 30, 0, 0, 5}}
+            db.tblTicketCollection.Insert(New tblTicketRow With {.Company_ID = c.Company_ID, .JobNum = b.Bid_ID, .JobDate = Today.AddDays(t(5)),
+                .Total = t(0), .MaterialTotal = t(1), .TruckingTotal = t(2), .Tax = t(3), .Tax2 = t(4),
+                .MaterialQty = 10, .MaterialRateUnit = "Tons", .TruckQty = 1, .TruckRateUnit = "Loads"})
+        Next
+        Return c
+    End Function
+
+    Private Function InvoiceRun(c As tblCustRow) As Integer
+        Dim f As New frmMain()
+        f.GetType().GetProperty("cnTrucking", NP).SetValue(f, Common.Connection, Nothing)
+        f.GetType().GetField("db", NP).SetValue(f, db)
+        Return Run(f, "InvoiceRun", c.Company_ID, Today, Nothing)
+    End Function
+
+    Private Function PayCash(c As tblCustRow, amount As Decimal) As tblReceiptRow
+        Dim f As New frmNewPaymentByCash(db, c)
+        Ctl(f, "tbAmount").Value = amount
+        Run(f, "btnApply_Click", Nothing, EventArgs.Empty)
+        Return db.tblReceiptCollection.GetAsArray("Company_ID=" & c.Company_ID, "Receipt_ID DESC")(0)
+    End Function
+
+    ' Answers the message boxes the code shows, as a user pressing OK.
+    Private Shared Sub PressOk()
+        Dim t As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.GetType().Name.Contains("MessageBox") Then f.Close() : Exit For
+                               Next
+                           End Sub
+    End Sub
+
+    <Fact>
+    Public Sub InvoiceRunBillsTheTicketsUpToTheDate()
+        Dim c = CustomerWithTickets("w11 run")
+        Common.prefs.AccountingSoftware = 1
+        Dim gl = db.tblGLJournalEntriesCollection.GetAll().Length
+        Assert.Equal(1, InvoiceRun(c))
+        Common.prefs.AccountingSoftware = 0
+        Dim inv = db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing).Single()
+        Assert.Equal({165D, 155, 6, 4, 90, 65, 165, 20, 2}, {inv.TotalAmount, inv.InvoiceAmount, inv.Tax, inv.Tax2, inv.MaterialTotal, inv.TruckingTotal, inv.InvoiceBalance, inv.Tons, inv.TruckingLoads})
+        Dim tickets = db.tblTicketCollection.GetAsArray("Company_ID=" & c.Company_ID, "JobDate")
+        Assert.Equal({inv.InvoiceNum, inv.InvoiceNum, 0}, tickets.Select(Function(t) t.InvoiceNum))
+        Assert.Equal({True, True, False}, tickets.Select(Function(t) t.Invoiced))
+        Assert.Equal(Today, db.tblCustCollection.GetByPrimaryKey(c.Company_ID).LastInvoiceDate)
+        Dim entries = db.tblGLJournalEntriesCollection.GetAll().Skip(gl)
+        Assert.Equal({165D, -65, -90, -6, -4}, entries.Select(Function(j) j.Amount))
+        Assert.Equal(0, InvoiceRun(c))
+    End Sub
+
+    <Fact>
+    Public Sub CashPaymentIsAppliedAcrossInvoicesAndKeepsTheRest()
+        Dim c = CustomerWithTickets("w11 cash")
+        InvoiceRun(c)
+        Dim manual As New frmNewManualInvoice(db, c)
+        Ctl(manual, "tbAmount").Value = 80
+        PressOk()
+        Run(manual, "btnApply_Click", Nothing, EventArgs.Empty)
+        Dim r = PayCash(c, 300)
+        Assert.Equal({0D, 0}, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing).Select(Function(i) i.InvoiceBalance))
+        Assert.Equal(55D, r.UnallocatedPayment)
+        Assert.Equal(55D, New Customer(db, c).AvailableOverpayment)
+    End Sub
+
+    <Fact>
+    Public Sub OpenCreditIsAppliedToAnInvoice()
+        Dim c = CustomerWithTickets("w11 credit")
+        InvoiceRun(c)
+        Dim cust As New Customer(db, c)
+        cust.AddCredit(50)
+        Dim inv As New cInvoice(db, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing)(0))
+        Dim f As New frmNewPaymentByCredit(db, cust, inv)
+        Run(f, "frmNewPaymentByCredit_Load", Nothing, EventArgs.Empty)
+        Ctl(f, "tbAmount").Value = 30
+        Run(f, "btnApply_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(135D, db.tblInvoiceCollection.GetByPrimaryKey(inv.InvoiceNum).InvoiceBalance)
+        Assert.Equal(20D, cust.AvailableCredit)
+    End Sub
+
+    <Fact>
+    Public Sub VoidingAnInvoiceFreesItsTicketsAndPayments()
+        Dim c = CustomerWithTickets("w11 void")
+        InvoiceRun(c)
+        Dim r = PayCash(c, 100)
+        Dim inv As New cInvoice(db, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing)(0))
+        PressOk()
+        inv.VoidInvoice()
+        Assert.Null(db.tblInvoiceCollection.GetByPrimaryKey(inv.InvoiceNum))
+        Assert.All(db.tblTicketCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing), Sub(t) Assert.False(t.Invoiced Or t.InvoiceNum <> 0))
+        Assert.Equal(100D, db.tblReceiptCollection.GetByPrimaryKey(r.Receipt_ID).UnallocatedPayment)
+        Assert.Empty(db.tblInvPaymentCollection.GetAsArray("PaymentRN=" & r.Receipt_ID, Nothing))
+    End Sub
+End Class
