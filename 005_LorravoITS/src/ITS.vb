@@ -68,7 +68,8 @@ Public Class Common
             lmsg.To = "support@company.example"
             lmsg.From = "support@company.example"
             lmsg.Subject = "ITS v" & Application.ProductVersion & " Error report on " & Now & "."
-            lmsg.Body = ExceptionToString(ex)
+            ' Under Mono the stack trace's lines end in a bare LF, which mail servers refuse: CRLF throughout.
+            lmsg.Body = ExceptionToString(ex).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             SmtpMail.SmtpServer = "mail.company.example"
             SmtpMail.Send(lmsg)
             MsgBox("Thank you for submitting this report.  Lorravo Technical Support will research your current issue.", _

@@ -42,6 +42,11 @@ Public Class JobDetailsControl
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click
         If Not ccDetail.IsValid() Then Return
         Dim r As DataRow = table.NewRow()
+        ' Rates start at 0 and units empty (a table that LoadBid filled has no such defaults).
+        For Each c As DataColumn In table.Columns
+            If c.DataType Is GetType(Decimal) OrElse (c.DataType Is GetType(Integer) And Not c.AutoIncrement) Then r(c) = 0
+            If c.DataType Is GetType(String) Then r(c) = ""
+        Next
         r("Bid_ID") = BidID
         r("Type") = "0"
         table.Rows.Add(r)

@@ -468,8 +468,8 @@ Partial Public Class frmMain
         Next
 
         ' The default range runs from the first customer to the last, so every customer is
-        ' covered. With no customers, SelectedIndex = 0 throws ArgumentOutOfRangeException.
-        Me.cbARStartCompany.SelectedIndex = 0
+        ' covered. With no customers (a new database) there is nothing to select.
+        If Me.cbARStartCompany.Items.Count > 0 Then Me.cbARStartCompany.SelectedIndex = 0
         ' With no customers this index is -1, which leaves the combo box with no selection.
         Me.cbARStopCompany.SelectedIndex = Me.cbARStopCompany.Items.Count - 1
 

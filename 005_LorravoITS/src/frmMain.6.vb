@@ -211,6 +211,8 @@ Partial Public Class frmMain
             lblTicketCover.Visible = False
 
             currentTicket = theTicket
+            ' The panel is rebuilt (as for a new ticket) so it offers save, print and delete.
+            InitTicketPanel(Nothing, Nothing)
             StopBusy()
             ' This is cleared last, so the control updates above don't mark the ticket as changed.
             hasChanges = False

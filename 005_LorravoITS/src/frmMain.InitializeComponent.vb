@@ -97,6 +97,7 @@ Partial Public Class frmMain
             t.IsCurrency = True
         Next
         lvTicketsJob = Cols(New ListView, "Material", "Material rate", "Truck rate", "Driver rate", "OT rate", "Broker rate", "Miles")
+        lvTicketsJob.MultiSelect = False  ' one job line per ticket: LoadTicket's pick replaces the default first line
         lblTicketCover = New Label With {.Text = "Start or find a ticket from the Ticket Menu.", .Dock = DockStyle.Fill}
         tpTickets = Page("Tickets")
         tpTickets.Controls.Add(lblTicketCover)
@@ -212,9 +213,11 @@ Partial Public Class frmMain
         btnAccountingExport = Make(Of Button)("Export")
         lvAccounts = Cols(New GlacialComponents.Controls.GlacialList, "Description", "Name", "Number")
         tpConfigAccounting = Page("Accounting")
-        Lay(tpConfigAccounting, Nothing, rbAccountingSoftwareNone, Nothing, rbAccountingSoftwareQuickbooks,
-            Nothing, rbAccountingSoftwareQuickbooksIntegrated, Nothing, rbAccountingSoftwareCSV, Nothing, rbAccountingSoftwarePeachtree,
-            Nothing, rbAccountingSoftwareMyOB, Nothing, rbAccountingSoftwareAccPak, "QuickBooks file", btnBrowseForAccountingFile,
+        ' The seven choices share one panel, so checking one clears the others.
+        Dim rbs As New FlowLayoutPanel With {.AutoSize = True, .WrapContents = False}
+        rbs.Controls.AddRange(New Control() {rbAccountingSoftwareNone, rbAccountingSoftwareQuickbooks, rbAccountingSoftwareQuickbooksIntegrated,
+            rbAccountingSoftwareCSV, rbAccountingSoftwarePeachtree, rbAccountingSoftwareMyOB, rbAccountingSoftwareAccPak})
+        Lay(tpConfigAccounting, Nothing, rbs, "QuickBooks file", btnBrowseForAccountingFile,
             "Tax 1 label", tbAccountingTax1Label, "Tax 1 %", tbAccountingTax1Percent, "Tax 2 label", tbAccountingTax2Label,
             "Tax 2 %", tbAccountingTax2Percent, Nothing, btnAccountingExport, "G/L accounts", lvAccounts)
 
