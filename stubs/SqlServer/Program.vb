@@ -68,12 +68,9 @@ Module Program
     Sub RunTool(tool As String, args As String, stdinFile As String, stdoutFile As String)
         Dim p As New ProcessStartInfo(tool, "-h127.0.0.1 -u" & MyUser & " -p" & MyPassword & " " & args) With {
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Using pr = Process.Start(p)
-            Dim copy = New Thread(Sub()
-                                      Using f = If(stdoutFile Is Nothing, Stream.Null, File.Create(stdoutFile))
-                                          pr.StandardOutput.BaseStream.CopyTo(f)
-                                      End Using
-                                  End Sub)
+        If stdoutFile IsNot Nothing Then Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(stdoutFile)))
+        Using out = If(stdoutFile Is Nothing, Stream.Null, File.Create(stdoutFile)), pr = Process.Start(p)
+            Dim copy = New Thread(Sub() pr.StandardOutput.BaseStream.CopyTo(out))
             copy.Start()
             If stdinFile IsNot Nothing Then
                 Using f = File.OpenRead(stdinFile) : f.CopyTo(pr.StandardInput.BaseStream) : End Using
