@@ -30,7 +30,7 @@ Public Class ToolsTests
     Public Sub IsClientCurrentComparesTblUpdateVersion(version As String, current As Boolean)
         TestDb.Open()
         Dim c As New SqlCommand("UPDATE tblUpdate SET ApplicationUpdateFileVersion=@v", Common.Connection)
-        c.Parameters.AddWithValue("@v", If(version, Application.ProductVersion))
+        c.Parameters.AddWithValue("@v", If(CObj(version), DBNull.Value))
         c.ExecuteNonQuery()
         Assert.Equal(current, Lorravo.ITS.Update.IsClientCurrent())
     End Sub
