@@ -499,7 +499,7 @@ Public Class frmBackup
 
     Private Sub btnFTPBackupWebsite_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles btnFTPBackupWebsite.LinkClicked
         Dim psi As String = "http://www.vendor.example/ftpbackup/"
-        Process.Start(psi)
+        StartProcess(psi)
     End Sub
 
     ''' <summary>
