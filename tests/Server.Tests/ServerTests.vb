@@ -2,12 +2,6 @@
 Public Class ServerTests
     Const Cs As String = "data source=127.0.0.1\Lorravo;user id=sa;password=x;Pooling=false;Connect Timeout=3"
 
-    ' The test host joins the display before the install helper's processes come and go: a first
-    ' connection made after them is at times refused.
-    Shared Sub New()
-        Call New System.Windows.Forms.Form().Dispose()
-    End Sub
-
     Shared Function Answers() As Boolean
         Try
             Using cn As New SqlConnection(Cs)
