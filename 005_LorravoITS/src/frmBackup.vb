@@ -139,7 +139,7 @@ Public Class frmBackup
     End Sub
 
     ' The "Restore database" link shows the restore panel, listing this database's backup file (the one that Backup now and
-    ' the scheduled jobs write); btnRestore still asks for any backup file.
+    ' the scheduled jobs write); its Restore button runs the old link handler, which asks for any backup file.
     Private Sub btnShowRestorePanel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles btnShowRestore.LinkClicked
         TreeListView1.Items.Clear()
         Dim f As String = "C:\Program Files\Lorravo\Intelligent Trucking Solution\BACKUP\" & databaseName & ".BAK"
@@ -155,7 +155,7 @@ Public Class frmBackup
         pnlRestore.Visible = True
     End Sub
 
-    Private Sub btnShowRestore_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub btnShowRestore_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRestore.Click
         ' RESTORE FROM DISK opens the path on the database server's machine, so the file picked
         ' here must be reachable there.
         If ServerIsLocal() Then
