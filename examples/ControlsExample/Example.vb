@@ -54,14 +54,50 @@ Public Class Example
         tasks.AddPanel("Results", True).AddListView("lvNames", names)
         AddHandler tasks.OnButtonClick, Sub(n As String) status.Text = n & " clicked; tbName = " & tasks.GetControlValue("tbName") & ", cbMaterial = " & tasks.GetControlValue("cbMaterial")
 
-        Dim records As New TaskPanel With {.Dock = DockStyle.Fill}
-        records.Initialize(New SqlClient.SqlDataAdapter, names, "ID", 60, "Material")
-        records.AddCriterion("Name", Criteria.TextField, "=", "Name", "")
-        records.AddReturnColumn("Name")
-        AddHandler records.RecordSelected, Sub(ByRef dr As DataRow) status.Text = "TaskPanel record: " & dr("Name")
-        AddHandler records.RecordCreated, Sub() status.Text = "TaskPanel new record"
+        ' The TaskPanel works on TRUCKING.dbo.tblMaterial on the SQL Server stand-in (start it first: stubs/SqlServer/start),
+        ' where sp_attach_db makes TRUCKING from the program's schema script; its table starts empty and holds the current record.
+        Dim cn As New SqlClient.SqlConnection("data source=127.0.0.1\LORRAVO;user id=sa;password=x")
+        Dim da As New SqlClient.SqlDataAdapter("SELECT Material_ID, Material FROM TRUCKING.dbo.tblMaterial WHERE Material_ID = @Material_ID", cn)
+        da.SelectCommand.Parameters.Add("@Material_ID", SqlDbType.Int)
+        da.InsertCommand = New SqlClient.SqlCommand("INSERT INTO TRUCKING.dbo.tblMaterial (Material) VALUES (@Material); SELECT @@IDENTITY AS Material_ID", cn)
+        da.InsertCommand.Parameters.Add("@Material", SqlDbType.VarChar, 20, "Material")
+        da.UpdateCommand = New SqlClient.SqlCommand("UPDATE TRUCKING.dbo.tblMaterial SET Material = @Material WHERE Material_ID = @Material_ID", cn)
+        da.UpdateCommand.Parameters.Add("@Material", SqlDbType.VarChar, 20, "Material")
+        da.UpdateCommand.Parameters.Add("@Material_ID", SqlDbType.Int, 0, "Material_ID")
+        Dim dbs As New DataTable
+        Call New SqlClient.SqlDataAdapter("EXEC sp_helpdb", cn).Fill(dbs)
+        If dbs.Select("name = 'TRUCKING'").Length = 0 Then
+            Dim attach As New SqlClient.SqlCommand("EXEC sp_attach_db @dbname = @name", cn)
+            attach.Parameters.AddWithValue("@name", "TRUCKING")
+            cn.Open() : attach.ExecuteNonQuery()
+            For Each n As String In New String() {"Gravel", "Sand", "Sandstone", "Topsoil"}
+                da.InsertCommand.Parameters("@Material").Value = n : da.InsertCommand.ExecuteNonQuery()
+            Next
+            cn.Close()
+        End If
+        Dim materials As New DataTable("tblMaterial"), current As DataRow = Nothing
+        materials.Columns.Add("Material_ID", GetType(Integer)) : materials.Columns.Add("Material")
+        materials.PrimaryKey = New DataColumn() {materials.Columns("Material_ID")}
+        Dim material As New Lorravo.Controls.TextBox With {.Dock = DockStyle.Top}
 
-        Controls.AddRange(New Control() {records, tasks, left, status})
+        Dim records As New TaskPanel With {.Dock = DockStyle.Fill}
+        records.Initialize(da, materials, "Material_ID", 60, "Material")
+        records.AddCriterion("Name", Criteria.TextField, " LIKE ", "Material", "Sand%")
+        records.AddReturnColumn("Material")
+        AddHandler records.RecordSelected, Sub(ByRef dr As DataRow)
+                                               current = dr : material.Text = dr("Material")
+                                               status.Text = "TaskPanel record " & dr("Material_ID") & ": " & dr("Material")
+                                           End Sub
+        AddHandler records.RecordCreated, Sub()
+                                              materials.Clear() : current = materials.Rows.Add(0, "")
+                                              material.Text = "" : status.Text = "TaskPanel new record: type its name above, then Save"
+                                          End Sub
+        AddHandler records.RecordSaving, Sub()
+                                             current("Material") = material.Text : da.Update(materials)
+                                             status.Text = "TaskPanel saved record " & current("Material_ID") & ": " & current("Material")
+                                         End Sub
+
+        Controls.AddRange(New Control() {records, material, tasks, left, status})
         AddHandler Shown, Sub() records.LoadRecord(2)
     End Sub
 End Class
