@@ -98,11 +98,12 @@ Partial Public Class JobDetailControl
 			' unit.
 			cbMaterialUnit.Text = item.MaterialRateUnit
 
-			tbBidDetailDriverRate.Value = item.DriverRate
-			cbDriverUnit.Text = item.DriverRateUnit
-
+			' The truck rate goes first: its handler copies it over the driver rate.
 			tbBidDetailTruckRate.Value = item.TruckRate
 			cbTruckUnit.Text = item.TruckRateUnit
+
+			tbBidDetailDriverRate.Value = item.DriverRate
+			cbDriverUnit.Text = item.DriverRateUnit
 
 			tbBidDetailOTRate.Value = item.OTRate
 			cbOTUnit.Text = item.OTRateUnit

@@ -182,6 +182,10 @@ Partial Public Class TicketControl
     ''' values here.
     ''' </summary>
     Private Sub ClearControl()
+        ' Emptying the text alone keeps the selection under Mono, and MatchFound reads the selection.
+        For Each cb As Lorravo.Controls.ComboBox In New Lorravo.Controls.ComboBox() {cbCustomerName, cbFrom, cbTo, cbMaterial, cbDriverName}
+            cb.SelectedIndex = -1
+        Next
         Me.cbCustomerName.Text = ""
         Me.lblCustomerInfo.Text = ""
         ' A cleared ticket defaults to the current date and time.
@@ -211,11 +215,13 @@ Partial Public Class TicketControl
         Me.tbFromTicket.Text = ""
         Me.tbToTicket.Text = ""
 
+        Me.cbMaterial.SelectedIndex = -1
         Me.cbMaterial.Text = ""
         Me.tbMaterialQty.Text = CStr(0)
         Me.tbMaterialRate.Text = CStr(0)
         Me.cbMaterialUnit.Text = ""
 
+        Me.cbDriverName.SelectedIndex = -1
         Me.cbDriverName.Text = ""
         Me.tbDriverHours.Value = 0
         Me.tbDriverHourlyRate.Value = 0

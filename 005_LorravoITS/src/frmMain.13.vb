@@ -435,6 +435,17 @@ Partial Public Class frmMain
             End Select
         End If
 
+        If keyData = (Keys.Control Or Keys.P) Then
+            Select Case task.ToLower
+                Case "tickets"
+                    If Not (currentTicket Is Nothing) Then PrintTicket(Nothing, Nothing)
+                    Return True
+                Case "quicktickets"
+                    PrintQuickTicket(Nothing, Nothing)
+                    Return True
+            End Select
+        End If
+
         If keyData = Keys.F5 Then
             If task.ToLower = "tickets" Then
                 CopyTicket()

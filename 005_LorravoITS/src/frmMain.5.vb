@@ -311,6 +311,7 @@ Partial Public Class frmMain
             dbBids.UpdateDatarow(bid)
 
             daBids.Update(dsBids.tblBid)
+            tbBidID.Text = bid.Bid_ID
 
             ' Each detail row is pointed at the Bid_ID the bid row holds after daBids.Update, and
             ' the details are written again, so the details of a new bid carry the key the bid row
@@ -352,10 +353,10 @@ Partial Public Class frmMain
                     .CommandText &= " Bid_ID=@BidID"
                     .Parameters.Add("@BidID", ID)
                 Else
-                    ' BidDate is compared against the pickers' full values, time of day included.
+                    ' The pickers give whole days, so the end runs to the last second of the To day.
                     .CommandText &= "BidDate >= @StartBidDate AND BidDate <= @EndBidDate"
                     .Parameters.Add("@StartBidDate", startDate)
-                    .Parameters.Add("@EndBidDate", endDate)
+                    .Parameters.Add("@EndBidDate", endDate.AddDays(1).AddSeconds(-1))
                     If company <> "" Then
                         ' The company text is matched as a substring through a parameter, e.g.
                         ' "rock" becomes "%rock%".

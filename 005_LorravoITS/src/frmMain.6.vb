@@ -175,7 +175,11 @@ Partial Public Class frmMain
             daBidDetails.Fill(dsBidDetails)
             Me.BindingContext(dsBidDetails.tblBid_Detail).Position = 0
 
-            'Fill the forms
+            'Fill the forms; the driver first, as the job line's calculation uses the driver's percent
+            Dim theDriver As Drivers.tblDriverRow = dsDrivers.tblDriver.Rows.Find(theTicket.Driver_ID)
+            If Not theDriver Is Nothing Then
+                cbTicketDriverName.Text = theDriver.FirstName & " " & theDriver.LastName
+            End If
             Dim tOfLoad As Object = theTicket.TypeofLoad
             Me.Ticket_PopulateBidDetails(theTicket)
             ' The list item Tag holds the bid detail Type as text, so the item matching TypeofLoad
@@ -194,10 +198,6 @@ Partial Public Class frmMain
                 tbTicketCompany.Text = theCompany.Company
             End If
 
-            Dim theDriver As Drivers.tblDriverRow = dsDrivers.tblDriver.Rows.Find(theTicket.Driver_ID)
-            If Not theDriver Is Nothing Then
-                cbTicketDriverName.Text = theDriver.FirstName & " " & theDriver.LastName
-            End If
             ' A Pit_ID of 0 means no pit. SaveTicket stores 0 when the pit box has no match.
             If theTicket.Pit_ID > 0 Then
                 Dim thePit As Pits.tblPitRow = dsPits.tblPit.Rows.Find(theTicket.Pit_ID)
@@ -246,15 +246,6 @@ Partial Public Class frmMain
             If tbTicketTicket.Text = "" And tbTicketPitTicket.Text = "" Then
                 MsgBox("Please enter a valid ticket and pit ticket number.", MsgBoxStyle.Exclamation)
                 Return
-            End If
-
-            'Calculate the required fields, if necessary
-            If cbTicketDriverName.Text <> "" And tbTicketTruckNum.Text <> "" Then
-                theTicket.Category = "Gross Income"
-                theTicket.IncomeAmount = theTicket.DriverGross
-                ' Payroll is 22% of the driver gross. For example, a DriverGross of 500 gives a
-                ' PayrollAmount of 110.
-                theTicket.PayrollAmount = CSng(theTicket.DriverGross) * 0.22
             End If
 
             'Save any needed foreign keys.
@@ -306,12 +297,21 @@ Partial Public Class frmMain
 
             ' Control values are pushed into the row before the adapter sends it to the database.
             dbTickets.UpdateDatarow(theTicket)
+            'Calculate the required fields, if necessary, from the driver gross just written
+            If cbTicketDriverName.Text <> "" And tbTicketTruckNum.Text <> "" Then
+                theTicket.Category = "Gross Income"
+                theTicket.IncomeAmount = theTicket.DriverGross
+                ' Payroll is 22% of the driver gross. For example, a DriverGross of 500 gives a
+                ' PayrollAmount of 110.
+                theTicket.PayrollAmount = CSng(theTicket.DriverGross) * 0.22
+            End If
             daTickets.Update(dsTickets)
 
             'Some user output stuff
             StopBusy()
             hasChanges = False
             MsgBox("The ticket was saved successfully.", MsgBoxStyle.Information)
+            If prefs.AutoPrintTicket Then PrintTicket(Nothing, Nothing)
             InitTicketPanel(Nothing, Nothing)
             Me.lvTicketsJob.Focus()
         Catch ex As Exception
@@ -340,14 +340,14 @@ Partial Public Class frmMain
                 Next
             End With
 
-            'Create new ticket for the same company as the current one
-            Dim theTicket As Tickets.tblTicketRow = dsTickets.tblTicket.NewRow
-
             ' Company_ID is read before dsTickets.Clear, because Clear removes currentTicket from
             ' the table. This company is the only value carried over to the copy.
-            theTicket.Company_ID = currentTicket.Item("Company_ID")
-
+            Dim companyID As Integer = currentTicket.Item("Company_ID")
             dsTickets.Clear()
+
+            'Create new ticket for the same company as the current one
+            Dim theTicket As Tickets.tblTicketRow = dsTickets.tblTicket.NewRow
+            theTicket.Company_ID = companyID
             dsTickets.tblTicket.Rows.Add(theTicket)
 
             currentTicket = theTicket
@@ -425,7 +425,7 @@ Partial Public Class frmMain
                 Else
                     .CommandText &= " JobDate >= @StartDate AND JobDate <= @EndDate"
                     .Parameters.Add("@StartDate", d1)
-                    .Parameters.Add("@EndDate", d2)
+                    .Parameters.Add("@EndDate", d2.AddDays(1).AddSeconds(-1))  ' to the end of the To day
                     If s2 <> "" Then
                         .CommandText &= " AND Company_ID IN (select company_id from tblCust where Company like @Company)"
                         ' The name is matched anywhere in the company name. A % or _ typed by the

@@ -278,6 +278,7 @@ Partial Public Class frmMain
                 ' message.
                 If ccTicket.UpdateDatabase Then
                     MsgBox("The ticket was saved successfully.", MsgBoxStyle.Information)
+                    If prefs.AutoPrintTicket Then PrintQuickTicket(Nothing, Nothing)
                 Else
                     MsgBox("The ticket was not saved.", MsgBoxStyle.Exclamation)
                 End If
@@ -354,7 +355,7 @@ Partial Public Class frmMain
                 Else
                     .CommandText &= " JobDate >= @StartDate AND JobDate <= @EndDate"
                     .Parameters.Add("@StartDate", dateStart)
-                    .Parameters.Add("@EndDate", dateEnd)
+                    .Parameters.Add("@EndDate", dateEnd.AddDays(1).AddSeconds(-1))  ' to the end of the To day
                     If companyName <> "" Then
                         .CommandText &= " AND Company_ID IN (select company_id from tblCust where Company like @Company)"
                         ' The % signs on both sides make the company filter a substring match,

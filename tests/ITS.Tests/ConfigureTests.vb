@@ -4,20 +4,10 @@ Public Class ConfigureTests
     Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
     Private Shared main As frmMain
 
-    ' Main_Load on the test database (the registry names it for the start, as MainWindowTests does), then the
-    ' Configure button (InitConfig) and the page's tab.
+    ' Main_Load on the test database, then the Configure button (InitConfig) and the page's tab.
     Private Shared Function Screen(page As String) As frmMain
         If main Is Nothing Then
-            TestDb.Open()
-            Dim key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Lorravo\ITS")
-            Dim was = key.GetValue("DatabaseName")
-            key.SetValue("DatabaseName", Common.Connection.Database)
-            main = New frmMain()
-            Try
-                main.Show()
-            Finally
-                If was Is Nothing Then key.DeleteValue("DatabaseName") Else key.SetValue("DatabaseName", was)
-            End Try
+            main = TestDb.ShowMain()
             main.InitConfig()
         End If
         C(main, "tcConfigure").SelectedTab = C(main, page)

@@ -13,20 +13,11 @@ Public Class MainWindowTests
         Return t
     End Function
 
-    ' Main_Load on a new, empty database (the registry names it, as Tools > Use would): connect, demo licence,
+    ' Main_Load on a new, empty database (TestDb.ShowMain): connect, demo licence,
     ' lookups, then the quick-ticket screen with the bid and ticket buttons hidden.
     <Fact>
     Public Sub MainWindowLoadsOnEmptyDatabase()
-        TestDb.Open()
-        Dim key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Lorravo\ITS")
-        Dim was = key.GetValue("DatabaseName")
-        key.SetValue("DatabaseName", Common.Connection.Database)
-        Dim f As New frmMain()
-        Try
-            f.Show()
-        Finally
-            If was Is Nothing Then key.DeleteValue("DatabaseName") Else key.SetValue("DatabaseName", was)
-        End Try
+        Dim f = TestDb.ShowMain()
         Assert.Same(Ctl(f, "tpQuickTicket"), Ctl(f, "TabControl1").SelectedTab)
         Assert.False(Ctl(f, "tbMain").Buttons(0).Visible)
         Assert.Equal("DEMO", frmMain.license.SerialNumber)

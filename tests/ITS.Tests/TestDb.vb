@@ -21,4 +21,20 @@ Module TestDb
         Common.Connection = cn
         Return New Lorravo.ITS.ITSDB.ITSDB(cn)
     End Function
+
+    ' Main_Load on the test database (the registry names it for the start, as Tools > Use would), so the start's
+    ' lookups hold the rows made before it.
+    Function ShowMain() As frmMain
+        Open()
+        Dim key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Lorravo\ITS")
+        Dim was = key.GetValue("DatabaseName")
+        key.SetValue("DatabaseName", Common.Connection.Database)
+        Dim f As New frmMain()
+        Try
+            f.Show()
+        Finally
+            If was Is Nothing Then key.DeleteValue("DatabaseName") Else key.SetValue("DatabaseName", was)
+        End Try
+        Return f
+    End Function
 End Module

@@ -136,4 +136,99 @@ Public Class TicketTests
         Assert.Equal(525D, CDec(f.tbTicketTotal.Value))
         host.Close()
     End Sub
+
+    ' Issue 17: the Tickets and Bids screens on the main window.
+    Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+
+    ' Runs a private handler of the main window as its link or key would, closing the message boxes it shows.
+    Private Shared Function Run(f As frmMain, name As String, ParamArray args() As Object) As Object
+        Dim t As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(m) m.Modal).ToList().ForEach(Sub(m) m.Close())
+        Run = GetType(frmMain).GetMethod(name, NP).Invoke(f, args)
+        t.Dispose()
+    End Function
+
+    ' A customer, material, two drivers (25 % and 50 %), each with a bid line at 100 a load for trucking and a ticket of
+    ' 3 loads (driver gross 75 and 150), made before the main window starts; then the 25 % driver's ticket loaded on the
+    ' Tickets screen after the other one.
+    Private Shared Function LoadedTicket(db As ITSDB, name As String, ByRef f As frmMain) As tblTicketRow
+        Dim c As New tblCustRow With {.Company = name & " Co", .TaxNumber = "", .LastInvoiceDate = Today, .AccountOpenedDate = Today}
+        db.tblCustCollection.Insert(c)
+        Dim m As New tblMaterialRow With {.Material = name & " Gravel"}
+        db.tblMaterialCollection.Insert(m)
+        Dim tickets As New List(Of tblTicketRow)
+        For Each pct As Decimal In {50, 25}
+            Dim d As New tblDriverRow With {.FirstName = "Wes" & pct, .LastName = name, .TruckNum = "T" & pct, .Percentage = pct,
+                .BirthDate = Today, .DateofHire = Today, .TerminationDate = Today}
+            db.tblDriverCollection.Insert(d)
+            Dim b As New tblBidRow With {.Company_ID = c.Company_ID, .FromLocation = "pit", .ToLocation = "site", .BidDate = Today,
+                .Comment = "", .JobNum = "", .PONum = "", .Verify1 = "", .Verify2 = "", .Verify3 = ""}
+            db.tblBidCollection.Insert(b)
+            db.tblBid_DetailCollection.Insert(New tblBid_DetailRow With {.Bid_ID = b.Bid_ID, .Type = CStr(m.Material_ID), .TruckRate = 100,
+                .DriverRate = 80, .MaterialRateUnit = "Loads", .TruckRateUnit = "Loads", .DriverRateUnit = "Loads", .OTRateUnit = "Loads", .BrokerRateUnit = "Loads"})
+            Dim t As New tblTicketRow With {.Company_ID = c.Company_ID, .JobNum = b.Bid_ID, .Driver_ID = d.Driver_ID, .TypeofLoad = CStr(m.Material_ID),
+                .Load_TimeTicketNum = 1700 + pct, .TruckNum = d.TruckNum, .TruckQty = 3, .DriverGross = 3 * pct, .JobDate = Today, .FromLocation = "pit", .ToLocation = "site", .BillingNum = ""}
+            db.tblTicketCollection.Insert(t)
+            tickets.Add(t)
+        Next
+        f = TestDb.ShowMain()
+        Run(f, "InitTickets", False)
+        Run(f, "LoadTicket", tickets(0).Ticket_ID)
+        Run(f, "LoadTicket", tickets(1).Ticket_ID)
+        Return tickets(1)
+    End Function
+
+    ' A fourth load makes the gross its own driver's 25 % of 4 x 100, and the save stores payroll (22 %) and income from it.
+    <Fact>
+    Public Sub BidTicketSaveStoresPayrollOfItsOwnDriverGross()
+        Dim db = TestDb.Open(), f As frmMain = Nothing
+        Dim t = LoadedTicket(db, "w17 pay", f)
+        f.tbTicketTruckQty.Text = "4"
+        Assert.Equal(100D, CDec(f.tbTicketDriverGross.Value))
+        Run(f, "SaveTicket", Nothing, EventArgs.Empty)
+        Dim row = db.tblTicketCollection.GetByPrimaryKey(t.Ticket_ID)
+        Assert.Equal({100D, 22D, 100D}, {row.DriverGross, row.PayrollAmount, row.IncomeAmount})
+        f.Close()
+    End Sub
+
+    ' F5 makes a new ticket for the current ticket's customer.
+    <Fact>
+    Public Sub CopiedTicketKeepsTheCustomer()
+        Dim db = TestDb.Open(), f As frmMain = Nothing
+        Dim t = LoadedTicket(db, "w17 copy", f)
+        Run(f, "CopyTicket")
+        Dim copy As Tickets.tblTicketRow = GetType(frmMain).GetField("currentTicket", NP).GetValue(f)
+        Assert.Equal(t.Company_ID, copy.Company_ID)
+        Assert.Equal(DataRowState.Added, copy.RowState)
+        f.Close()
+    End Sub
+
+    ' The quick-ticket search's default range (this month up to today) finds the tickets of late today.
+    <Fact>
+    Public Sub QuickTicketSearchIncludesTheToDay()
+        Dim db = TestDb.Open()
+        Dim c As New tblCustRow With {.Company = "w17 today Co", .TaxNumber = "", .LastInvoiceDate = Today, .AccountOpenedDate = Today}
+        db.tblCustCollection.Insert(c)
+        For n = 1 To 2
+            db.tblTicketCollection.Insert(New tblTicketRow With {.Company_ID = c.Company_ID, .Load_TimeTicketNum = 1710 + n, .JobDate = Today.AddHours(23)})
+        Next
+        Dim f = TestDb.ShowMain()
+        f.taskMain.Controls.Find("tbTaskSearchName", True)(0).Text = "w17 today"
+        Run(f, "SearchForQuickTickets", Nothing, EventArgs.Empty)
+        Dim results As ListView = GetType(frmMain).GetField("lvQuickTicketResults", NP).GetValue(f)
+        Assert.Equal(2, results.Items.Count)
+        f.Close()
+    End Sub
+
+    ' A bid loaded and saved again keeps its line's driver rate, though the truck rate's box copies itself into it when typed.
+    <Fact>
+    Public Sub ReloadedBidKeepsItsDriverRate()
+        Dim db = TestDb.Open(), f As frmMain = Nothing
+        Dim t = LoadedTicket(db, "w17 bid", f)
+        Run(f, "InitBids")
+        Run(f, "LoadBid", t.JobNum)
+        Assert.True(Run(f, "SaveBid"))
+        Assert.Equal(80D, db.tblBid_DetailCollection.GetAsArray("Bid_ID=" & t.JobNum, Nothing).Single().DriverRate)
+        f.Close()
+    End Sub
 End Class
