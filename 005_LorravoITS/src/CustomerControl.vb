@@ -58,6 +58,7 @@ Public Class CustomerControl
         tbState.Text = ""
         tbTaxNumber.Text = ""
         tbZip.Text = ""
+        cbExempt.Checked = False
 
     End Sub
 
@@ -75,6 +76,7 @@ Public Class CustomerControl
             tbState.Text = item.State
             tbTaxNumber.Text = item.TaxNumber
             tbZip.Text = item.Zip
+            cbExempt.Checked = item.SurchargeExempt
 
             ' CurrentDatabase must be assigned before a row is selected, because the balance is
             ' read through it.
@@ -113,6 +115,7 @@ Public Class CustomerControl
             item.State = tbState.Text
             item.TaxNumber = tbTaxNumber.Text
             item.Zip = tbZip.Text
+            item.SurchargeExempt = cbExempt.Checked
 
         Catch ex As Exception
             Throw New Exception("Exception in CustomerControl.UpdateSourceFromControl", ex)
@@ -143,6 +146,7 @@ Public Class CustomerControl
         If Not tbState.Text = item.State Then _HasChanges = True
         If Not tbTaxNumber.Text = item.TaxNumber Then _HasChanges = True
         If Not tbZip.Text = item.Zip Then _HasChanges = True
+        If Not cbExempt.Checked = item.SurchargeExempt Then _HasChanges = True
 
         If _HasChanges Then
             UpdateSourceFromControl()

@@ -277,6 +277,7 @@ Public Class cInvoice
             End With
             db.tblInvPaymentCollection.Insert(ip)
             Me.InvoiceBalance -= amount
+            Me.Payments += amount
             db.tblInvoiceCollection.Update(Me)
             ' The receipt is passed ByRef and changed in place, so the caller's row also shows the
             ' remaining unallocated amount.
@@ -339,6 +340,7 @@ Public Class cInvoice
             End With
             db.tblInvPaymentCollection.Insert(ip)
             Me.InvoiceBalance -= payment
+            Me.Payments += payment
             db.tblInvoiceCollection.Update(Me)
             If prefs.AccountingSoftware > 0 Then
                 Dim jrnl As New tblGLJournalEntriesRow
@@ -369,6 +371,7 @@ Public Class cInvoice
             ' Expects a payment tied to a receipt through PaymentRN. The amount is returned to
             ' that receipt as unallocated money.
             Me.InvoiceBalance += payment.PaymentAmount
+            Me.Payments -= payment.PaymentAmount
             db.tblInvoiceCollection.Update(Me)
             receipt = db.tblReceiptCollection.GetByPrimaryKey(payment.PaymentRN)
             With receipt
@@ -404,6 +407,7 @@ Public Class cInvoice
             ' Undoes a credit: the balance rises, the customer's credit is restored and the row is
             ' deleted.
             Me.InvoiceBalance += credit.PaymentAmount
+            Me.Payments -= credit.PaymentAmount
             db.tblInvoiceCollection.Update(Me)
             c = New Customer(db, db.tblCustCollection.GetByPrimaryKey(credit.CustomerID))
             c.AddCredit(credit.PaymentAmount) '---Add back credit

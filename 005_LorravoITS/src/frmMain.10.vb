@@ -187,6 +187,8 @@ Partial Public Class frmMain
             ' The new company is inserted right away, so later edits reach the database through
             ' Update in SaveCompany.
             db.tblCustCollection.Insert(dr)
+            dsCompanies.tblCust.Clear()
+            daCompanies.Fill(dsCompanies.tblCust)
             Me.ccCustomer.SelectedObject = dr
             MsgBox("A new customer has been created.", MsgBoxStyle.Information)
             Common.StopBusy()
@@ -222,6 +224,8 @@ Partial Public Class frmMain
             ' Only a company that passes validation is written and has its change flag cleared.
             If ccCustomer.IsValid() Then
                 db.tblCustCollection.Update(ccCustomer.SelectedObject)
+                dsCompanies.tblCust.Clear()
+                daCompanies.Fill(dsCompanies.tblCust)
                 ccCustomer.HasChanges = False
             End If
 
@@ -237,6 +241,8 @@ Partial Public Class frmMain
         Try
             Common.StartBusy()
             db.tblCustCollection.Delete(Me.ccCustomer.SelectedObject)
+            dsCompanies.tblCust.Clear()
+            daCompanies.Fill(dsCompanies.tblCust)
             Me.ccCustomer.SelectedObject = Nothing
             Common.StopBusy()
             MsgBox("The company was deleted successfully.", MsgBoxStyle.Information)

@@ -710,12 +710,6 @@ Partial Public Class frmMain
                     .rbAccountingSoftwareQuickbooksIntegrated.Checked = True
                 Case 3
                     .rbAccountingSoftwareCSV.Checked = True
-                Case 4
-                    .rbAccountingSoftwarePeachtree.Checked = True
-                Case 5
-                    .rbAccountingSoftwareMyOB.Checked = True
-                Case 6
-                    .rbAccountingSoftwareAccPak.Checked = True
                 Case Else
                     Throw New System.Exception("Account software checkbox not enabled for selection")
             End Select

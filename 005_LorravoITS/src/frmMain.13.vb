@@ -202,6 +202,7 @@ Partial Public Class frmMain
                             If results("TransactionDate") <> currentDate Then
                                 If Not first Then
                                     ER = qb.DoRequests(requestMsgSet)
+                                    requestMsgSet.ClearRequests()
                                 End If
                                 req = requestMsgSet.AppendJournalEntryAddRq
 

@@ -172,7 +172,7 @@ Partial Public Class frmMain
                     sqlComm = New SqlClient.SqlCommand(sqlQuery, cnTrucking, tr)
                     sqlComm.ExecuteNonQuery()
                     sqlComm = Nothing
-                    If CBool(.Rows(i).Item("SurchargeExempt")) Then
+                    If Not CBool(.Rows(i).Item("SurchargeExempt")) Then
                         ' The surcharge is TruckingTotal times the tblConfig rate; for example,
                         ' 200.00 × 0.05 = 10.00. It is added to both TotalTrans and TotalAmount.
                         ' The other branch resets TotalTrans to 0 and adds only Total.

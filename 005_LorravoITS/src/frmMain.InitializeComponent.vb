@@ -207,6 +207,8 @@ Partial Public Class frmMain
         rbAccountingSoftwarePeachtree = Make(Of RadioButton)("Peachtree")
         rbAccountingSoftwareMyOB = Make(Of RadioButton)("MYOB")
         rbAccountingSoftwareAccPak = Make(Of RadioButton)("AccPac")
+        ' Peachtree, MYOB and AccPac have no export: shown, not enabled for selection.
+        rbAccountingSoftwarePeachtree.Enabled = False : rbAccountingSoftwareMyOB.Enabled = False : rbAccountingSoftwareAccPak.Enabled = False
         btnBrowseForAccountingFile = Make(Of Button)("Browse...")
         tbAccountingTax1Label = New Lorravo.Controls.TextBox : tbAccountingTax1Percent = New Lorravo.Controls.TextBox
         tbAccountingTax2Label = New Lorravo.Controls.TextBox : tbAccountingTax2Percent = New Lorravo.Controls.TextBox

@@ -63,6 +63,10 @@ Namespace QBFC2_1Lib
             AppendJournalEntryAddRq = New IJournalEntryAdd
             Entries.Add(AppendJournalEntryAddRq)
         End Function
+
+        Public Sub ClearRequests()
+            Entries.Clear()
+        End Sub
     End Class
 
     Public Class RequestAttributes

@@ -126,4 +126,19 @@ Public Class ConfigureTests
         IO.File.Delete(file)
         Assert.Equal({"DATE,ACCNT,AMOUNT", day.ToString("d") & ",Cash,50.0000"}, lines)
     End Sub
+
+    ' Issue 18: an integrated export of two dates sends each date's journal entry to QuickBooks once.
+    <Fact>
+    Public Sub IntegratedExportSendsEachDateOnce()
+        Screen("tpConfigAccounting")
+        Dim d1 As New Date(2003, 9, 1), d2 As New Date(2003, 9, 2)
+        For Each d In {d1, d2}
+            Db.tblGLJournalEntriesCollection.Insert(New tblGLJournalEntriesRow With {.TransactionDate = d, .AccountID = 1, .Amount = 50})
+        Next
+        Dim journal = IO.Path.Combine(IO.Path.GetTempPath(), "QuickBooks-journal.txt")
+        Dim before = If(IO.File.Exists(journal), IO.File.ReadAllLines(journal).Length, 0)
+        Click("ExportToAccounting", d1, d2, frmMain.AccountingSoftware.QuickbooksIntegrated)
+        Dim sent = IO.File.ReadAllLines(journal).Skip(before).Where(Function(l) l.StartsWith("JournalEntryAdd"))
+        Assert.Equal({CStr(d1), CStr(d2)}, sent.Select(Function(l) l.Substring(l.LastIndexOf(", date ") + 7)))
+    End Sub
 End Class

@@ -109,4 +109,33 @@ Public Class InvoiceTests
         Assert.Equal(100D, db.tblReceiptCollection.GetByPrimaryKey(r.Receipt_ID).UnallocatedPayment)
         Assert.Empty(db.tblInvPaymentCollection.GetAsArray("PaymentRN=" & r.Receipt_ID, Nothing))
     End Sub
+
+    ' Issue 18: the fuel surcharge (rate x trucking, 0.1 x 65) goes to the customer who is not exempt.
+    <Fact>
+    Public Sub InvoiceRunAddsTheSurchargeUnlessExempt()
+        Dim c = CustomerWithTickets("w18 surcharge"), x = CustomerWithTickets("w18 exempt")
+        x.SurchargeExempt = True : db.tblCustCollection.Update(x)
+        Dim rate As New SqlCommand("UPDATE tblConfig SET FuelSurcharge=@r", Common.Connection)
+        rate.Parameters.AddWithValue("@r", 0.1D) : rate.ExecuteNonQuery()
+        Try
+            InvoiceRun(c) : InvoiceRun(x)
+        Finally
+            rate.Parameters("@r").Value = 0D : rate.ExecuteNonQuery()
+        End Try
+        Dim inv = Function(r As tblCustRow) db.tblInvoiceCollection.GetAsArray("Company_ID=" & r.Company_ID, Nothing).Single()
+        Assert.Equal({6.5D, 171.5D, 0D, 165D}, {inv(c).FuelSurcharge, inv(c).TotalAmount, inv(x).FuelSurcharge, inv(x).TotalAmount})
+    End Sub
+
+    ' Issue 18: Payments moves with the balance when cash is applied and when that payment is removed.
+    <Fact>
+    Public Sub CashPaymentAndItsRemovalMovePayments()
+        Dim c = CustomerWithTickets("w18 payments")
+        InvoiceRun(c)
+        PayCash(c, 100)
+        Dim inv As New cInvoice(db, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing)(0))
+        Assert.Equal({100D, 65D}, {inv.Payments, inv.InvoiceBalance})
+        inv.RemoveInvoicePayment(inv.GetPaymentsOnInvoice()(0))
+        Dim after = db.tblInvoiceCollection.GetByPrimaryKey(inv.InvoiceNum)
+        Assert.Equal({0D, 165D}, {after.Payments, after.InvoiceBalance})
+    End Sub
 End Class
