@@ -155,7 +155,7 @@ Public Class frmBackup
         pnlRestore.Visible = True
     End Sub
 
-    Private Sub btnShowRestore_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRestore.Click
+    Private Sub btnShowRestore_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         ' RESTORE FROM DISK opens the path on the database server's machine, so the file picked
         ' here must be reachable there.
         If ServerIsLocal() Then

@@ -154,6 +154,9 @@ Public Class frmLoad
 	End Sub
 
 	Private Sub frmLoad_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
+		' Under Mono the closing window loses its focus and raises this again, so the handler is
+		' taken off first or it calls itself without end.
+		RemoveHandler MyBase.LostFocus, AddressOf frmLoad_LostFocus
 		If Not bShowProgress Then Me.Close()
 	End Sub
 

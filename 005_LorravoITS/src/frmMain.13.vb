@@ -458,7 +458,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub miHelp_Help_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miHelp_Help.Click
-        Dim strFile As String = Application.StartupPath & "\ITS.hlp"
+        Dim strFile As String = IO.Path.Combine(Application.StartupPath, "ITS.hlp")
         StartProcess(strFile)
     End Sub
 
