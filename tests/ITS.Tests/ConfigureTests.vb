@@ -26,8 +26,7 @@ Public Class ConfigureTests
 
     ' Runs a task-panel handler, closing the message boxes it shows as a user pressing OK would.
     Private Shared Sub Click(name As String, ParamArray args() As Object)
-        Dim t As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Dim t = Closer()
         GetType(frmMain).GetMethod(name, NP).Invoke(main, If(args.Length > 0, args, {Nothing, EventArgs.Empty}))
         t.Dispose()
     End Sub

@@ -6,13 +6,6 @@ Public Class MainWindowTests
         Return GetType(frmMain).GetProperty(name, NP).GetValue(f, Nothing)
     End Function
 
-    ' Closes the dialogs a step shows, as a user would.
-    Private Shared Function Closer() As Timer
-        Dim t As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
-        Return t
-    End Function
-
     ' Main_Load on a new, empty database (TestDb.ShowMain): connect, demo licence,
     ' lookups, then the quick-ticket screen with the bid and ticket buttons hidden.
     <Fact>

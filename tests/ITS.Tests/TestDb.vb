@@ -22,6 +22,13 @@ Module TestDb
         Return New Lorravo.ITS.ITSDB.ITSDB(cn)
     End Function
 
+    ' Closes the dialogs a step shows, as a user would, until it is disposed.
+    Function Closer() As Timer
+        Dim t As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Return t
+    End Function
+
     ' Main_Load on the test database (the registry names it for the start, as Tools > Use would), so the start's
     ' lookups hold the rows made before it.
     Function ShowMain() As frmMain

@@ -89,8 +89,7 @@ Public Class TicketTests
         Dim db = TestDb.Open()
         Assert.True(NewTicket(db, "w10dup", 9002).UpdateDatabase())
         Dim c = Fill(db, "w10dup", 9002)
-        Dim t As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Dim t = Closer()
         Assert.False(c.IsValid())
         t.Dispose()
         c.tbFromTicket.Text = "9003"
@@ -142,8 +141,7 @@ Public Class TicketTests
 
     ' Runs a private handler of the main window as its link or key would, closing the message boxes it shows.
     Private Shared Function Run(f As frmMain, name As String, ParamArray args() As Object) As Object
-        Dim t As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(m) m.Modal).ToList().ForEach(Sub(m) m.Close())
+        Dim t = Closer()
         Run = GetType(frmMain).GetMethod(name, NP).Invoke(f, args)
         t.Dispose()
     End Function

@@ -1,8 +1,7 @@
 Public Class ToolsTests
     ' Runs a private handler of the form as its event would, closing each message box it shows.
     Private Shared Sub Run(form As Object, name As String, ParamArray args() As Object)
-        Dim closer As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Dim closer = TestDb.Closer()
         form.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, args)
         closer.Dispose()
     End Sub
