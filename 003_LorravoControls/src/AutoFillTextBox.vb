@@ -66,8 +66,10 @@ Public Class AutoFillTextBox
 
     Public Sub SetText(ByVal text As String)
         Me.Text = text
-        ' Setting Text runs the lookup. The OnLostFocus call then either raises MatchWasFound or
-        ' resets the text to NoMatchText.
+        ' Setting Text runs the lookup, but not under Mono when the box is given back the match it
+        ' showed before it was emptied; LookupNow runs it then. The OnLostFocus call then either
+        ' raises MatchWasFound or resets the text to NoMatchText.
+        LookupNow()
         Me.OnLostFocus(Nothing)
     End Sub
 

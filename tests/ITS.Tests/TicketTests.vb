@@ -229,4 +229,17 @@ Public Class TicketTests
         Assert.Equal(80D, db.tblBid_DetailCollection.GetAsArray("Bid_ID=" & t.JobNum, Nothing).Single().DriverRate)
         f.Close()
     End Sub
+
+    ' Issue 23: a bid loaded after "Create a new bid" finds its company again, though the box showed that company before.
+    <Fact>
+    Public Sub BidLoadedAfterNewBidKeepsItsCompany()
+        Dim db = TestDb.Open(), f As frmMain = Nothing
+        Dim t = LoadedTicket(db, "w23 new", f)
+        Run(f, "InitBids")
+        Run(f, "LoadBid", t.JobNum)
+        Run(f, "NewBid", Nothing, EventArgs.Empty)
+        Run(f, "LoadBid", t.JobNum)
+        Assert.True(f.cbBidCompany.matchFound)
+        f.Close()
+    End Sub
 End Class
