@@ -449,11 +449,14 @@ Public MustInherit Class tblConfigCollection_Base
 
         Case DataRowState.Modified
 
-          ' MapRow reads the current values, so the WHERE clause uses the row's current Config_ID.
-          ' If the key itself was edited, the update targets the new key value.
-          Me.Update(Me.MapRow(row))
+          ' MapRow reads the current values, but the WHERE clause uses the row's original Config_ID,
+          ' so an edited key still targets the database row that was loaded.
+          Dim mappedRow As tblConfigRow = Me.MapRow(row)
+          mappedRow.Config_ID = CType(row(tblConfigCollection_Base.Config_IDColumnName, DataRowVersion.Original), Integer)
+          Dim updated As Boolean = Me.Update(mappedRow)
 
-          If acceptChanges Then
+          ' A row that matched nothing in the database is left Modified.
+          If acceptChanges AndAlso updated Then
             row.AcceptChanges()
           End If
 
