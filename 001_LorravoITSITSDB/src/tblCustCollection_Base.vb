@@ -402,9 +402,18 @@ Public MustInherit Class tblCustCollection_Base
             row = rows(i)
             Select Case row.RowState
                 Case DataRowState.Added
-                    ' Insert writes the new Company_ID only into the tblCustRow built by
-                    ' MapRow. The DataRow keeps the value its AutoIncrement column gave it.
-                    Me.Insert(MapRow(row))
+                    ' Insert writes the new Company_ID into the tblCustRow built by MapRow,
+                    ' and that value is then copied back into the DataRow's key column.
+                    Dim insertedRow As tblCustRow = MapRow(row)
+                    Me.Insert(insertedRow)
+                    Dim keyColumn As DataColumn = table.Columns(Company_IDColumnName)
+                    Dim keyWasReadOnly As Boolean = keyColumn.ReadOnly
+                    keyColumn.ReadOnly = False
+                    Try
+                        row(keyColumn) = insertedRow.Company_ID
+                    Finally
+                        keyColumn.ReadOnly = keyWasReadOnly
+                    End Try
                     If acceptChanges Then
                         row.AcceptChanges()
                     End If
@@ -849,6 +858,8 @@ Public MustInherit Class tblCustCollection_Base
         column.ReadOnly = True
         column.Unique = True
         column.AutoIncrement = True
+        column.AutoIncrementSeed = -1
+        column.AutoIncrementStep = -1
 
         column = table.Columns.Add(CompanyColumnName, GetType(String))
         ' The MaxLength values limit what the DataTable accepts when a value is set. A longer
