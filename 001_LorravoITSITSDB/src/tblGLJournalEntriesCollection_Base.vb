@@ -173,9 +173,18 @@ Public MustInherit Class tblGLJournalEntriesCollection_Base
 			row = rows(i)
 			Select Case row.RowState
 				Case DataRowState.Added
-					' The new key is set on the mapped object only. The DataRow keeps the
-					' TransactionID from its AutoIncrement column.
-					Insert(MapRow(row))
+					' The new key is set on the mapped object and then copied back into the
+					' DataRow, replacing the local key from its AutoIncrement column.
+					Dim inserted As tblGLJournalEntriesRow = MapRow(row)
+					Insert(inserted)
+					Dim keyColumn As DataColumn = table.Columns(TransactionIDColumnName)
+					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+					keyColumn.ReadOnly = False
+					Try
+						row(keyColumn) = inserted.TransactionID
+					Finally
+						keyColumn.ReadOnly = wasReadOnly
+					End Try
 					If acceptChanges Then row.AcceptChanges()
 				' A deleted row's current values cannot be read. RejectChanges restores them
 				' so the key is available, and Delete re-marks the row even if the database
@@ -385,6 +394,8 @@ Public MustInherit Class tblGLJournalEntriesCollection_Base
 		dataColumn.ReadOnly = True
 		dataColumn.Unique = True
 		dataColumn.AutoIncrement = True
+		dataColumn.AutoIncrementSeed = -1
+		dataColumn.AutoIncrementStep = -1
 		dataColumn = dataTable.Columns.Add(TransactionDateColumnName, GetType(Date))
 		dataColumn.AllowDBNull = False
 		dataColumn = dataTable.Columns.Add(AccountIDColumnName, GetType(Integer))
