@@ -276,7 +276,17 @@ Public MustInherit Class tblMaterialCollection_Base
        ' Unchanged and Detached rows fall to Case Else and make no database call.
        Select Case row.RowState
          Case DataRowState.Added
-           Insert(MapRow(row))
+           Dim newValue As tblMaterialRow = MapRow(row)
+           Insert(newValue)
+           ' Copy the database key back into the row so later edits and deletes find the record.
+           Dim idColumn As DataColumn = table.Columns(Material_IDColumnName)
+           Dim wasReadOnly As Boolean = idColumn.ReadOnly
+           idColumn.ReadOnly = False
+           Try
+             row(idColumn) = newValue.Material_ID
+           Finally
+             idColumn.ReadOnly = wasReadOnly
+           End Try
            If acceptChanges Then 
              row.AcceptChanges()
            End If
@@ -573,6 +583,8 @@ Public MustInherit Class tblMaterialCollection_Base
      column.ReadOnly = true
      column.Unique = true
      column.AutoIncrement = true
+     column.AutoIncrementSeed = -1
+     column.AutoIncrementStep = -1
 
      'Material
      column = dt.Columns.Add(MaterialColumnName, GetType(String))
