@@ -238,9 +238,18 @@ Public MustInherit Class tblPitCollection_Base
 
          Select Case row.RowState
             Case DataRowState.Added
-               ' MapRow copies the DataRow into a new tblPitRow, so the identity Insert assigns
-               ' goes onto that object, not onto the DataRow.
-               Insert(MapRow(row))
+               ' MapRow copies the DataRow into a new tblPitRow. The identity Insert assigns goes
+               ' onto that object and is then copied back onto the DataRow.
+               Dim inserted As tblPitRow = MapRow(row)
+               Insert(inserted)
+               Dim keyColumn As DataColumn = table.Columns(Pit_IDColumnName)
+               Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+               keyColumn.ReadOnly = False
+               Try
+                  row(keyColumn) = inserted.Pit_ID
+               Finally
+                  keyColumn.ReadOnly = wasReadOnly
+               End Try
                If acceptChanges Then row.AcceptChanges()
 
             Case DataRowState.Deleted
@@ -559,6 +568,8 @@ Public MustInherit Class tblPitCollection_Base
 		column.ReadOnly = True
 		column.Unique = True
 		column.AutoIncrement = True
+		column.AutoIncrementSeed = -1
+		column.AutoIncrementStep = -1
 
 		' MaxLength and AllowDBNull are enforced by the DataTable. A longer string or a missing
 		' value throws on the row before any database call.
