@@ -244,8 +244,17 @@ Public MustInherit Class tblReceiptCollection_Base
             Select Case row.RowState
                 Case DataRowState.Added
                     ' Insert writes the new identity to the tblReceiptRow built by MapRow;
-                    ' nothing here copies it back into the DataRow.
-                    Insert(MapRow(row))
+                    ' it is then copied back into the DataRow so later saves use it.
+                    Dim inserted As tblReceiptRow = MapRow(row)
+                    Insert(inserted)
+                    Dim idColumn As DataColumn = table.Columns(Receipt_IDColumnName)
+                    Dim idWasReadOnly As Boolean = idColumn.ReadOnly
+                    idColumn.ReadOnly = False
+                    Try
+                        row(idColumn) = inserted.Receipt_ID
+                    Finally
+                        idColumn.ReadOnly = idWasReadOnly
+                    End Try
                     If acceptChanges Then
                         row.AcceptChanges()
                     End If
@@ -537,6 +546,8 @@ Public MustInherit Class tblReceiptCollection_Base
         c.ReadOnly = True
         c.Unique = True
         c.AutoIncrement = True
+        c.AutoIncrementSeed = -1
+        c.AutoIncrementStep = -1
 
         c = result.Columns.Add(CheckNumColumnName, GetType(Integer))
         c.AllowDBNull = False
