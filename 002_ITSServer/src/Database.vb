@@ -35,6 +35,7 @@ Public Class Database
                 serverIP = oSubKey.GetValue("ServerIP")
                 serverInstance = oSubKey.GetValue("ServerInstance")
                 databaseName = oSubKey.GetValue("DatabaseName")
+                oSubKey.Close()
             End If
         Finally
             ' Finally runs even if reading the key threw. A registry write failure ends the
@@ -118,6 +119,7 @@ Public Class Database
             oSubKey.SetValue("ServerIP", serverIP)
             oSubKey.SetValue("ServerInstance", serverInstance)
             oSubKey.SetValue("DatabaseName", databaseName)
+            oSubKey.Close()
             SetDBRegKeys = True
         Catch ex As Exception
             ' A registry failure shows a dialog and ends the process here.
@@ -139,7 +141,7 @@ Public Class Database
 
     Private Shared Sub AttachDatabase(ByVal name As String)
         Try
-            Dim sql As String = "EXEC sp_attach_db @dbname = @name" & _
+            Dim sql As String = "IF DB_ID(@name) IS NULL EXEC sp_attach_db @dbname = @name" & _
                                         ", @filename1 = @filename1" & _
                                         ", @filename2 = @filename2"
             Dim sFolder As String = "c:\Program Files\Lorravo\" & _

@@ -43,6 +43,11 @@ Partial Public Class Session
             If CInt(Scalar("SELECT EXISTS(" & Rewrite(st.Substring(m.Length, e - m.Length)) & ")", pars)) = 1 Then Exec(st.Substring(e + 1).Trim(), pars)
             Return
         End If
+        m = Regex.Match(st, "^if\s+db_id\s*\(\s*(@\w+)\s*\)\s+is\s+null\s+(.+)$", RX)
+        If m.Success Then
+            If CLng(Scalar("SELECT COUNT(*) FROM information_schema.SCHEMATA WHERE SCHEMA_NAME = " & m.Groups(1).Value, pars)) = 0 Then Exec(m.Groups(2).Value, pars)
+            Return
+        End If
         m = Regex.Match(st, "^(BACKUP|RESTORE)\s+DATABASE\s+" & Name & "\s+(TO|FROM)\s+DISK\s*=\s*N?'((?:[^']|'')*)'", RX)
         If m.Success Then
             ' The backup file is a mariadb-dump script. Its path is taken as given, relative to this program's working folder,
