@@ -81,6 +81,7 @@ Public Class AutoFillTextBox
 
     Private lastval As String
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
+        If e IsNot Nothing Then MyBase.OnTextChanged(e)
         ' Selecting a match rewrites Text and re-enters this handler. Because lastval already
         ' holds the lowercase display text, that nested call exits at once.
         If lastval = Me.Text.ToLower Then Exit Sub
@@ -114,6 +115,7 @@ Public Class AutoFillTextBox
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
+        If e IsNot Nothing Then MyBase.OnLostFocus(e)
         If Not Me.LookupEnabled Then Exit Sub
         If matchFound Then
             RaiseEvent MatchWasFound(CStr(matchKeyID))
@@ -180,7 +182,8 @@ Public Class AutoFillTextBox
     Private Sub AutoFillTextBox_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Validating
         ' Text that Val reads as a positive number is taken as an id and replaced by that item's
         ' display text, e.g. "42" shows the item whose _ID is 42.
-        Dim i As Integer = CInt(Val(Me.Text))
+        Dim v As Double = Val(Me.Text)
+        Dim i As Integer = If(v > 0 AndAlso v <= Integer.MaxValue, CInt(v), 0)
         If i > 0 Then
             For Each iddata As ItemData In Me.Items
                 If iddata._ID = i Then
