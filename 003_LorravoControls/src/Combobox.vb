@@ -143,9 +143,9 @@ Public Class ComboBox
         Dim idx As Integer
 
         With cmb
-            ' Only the first item starting with the text is compared: with items "Ann Lee"
-            ' then "Ann", typing "Ann" selects nothing.
-            idx = .FindString(.Text)
+            ' The first item whose whole text equals the text is compared: with items
+            ' "Ann Lee" then "Ann", typing "Ann" selects "Ann".
+            idx = .FindStringExact(.Text)
             If Not idx < 0 Then
                 If .Text.ToLower = .Items(idx).ToString.ToLower Then
                     .SelectedIndex = idx
