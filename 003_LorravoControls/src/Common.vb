@@ -93,7 +93,13 @@ Public Class DataBinder
         For Each key As String In binds.Keys
             Try
                 Dim ctrl As Control = CType(binds.Item(key), Control)
-                ctrl.Text = ""
+                If TypeOf ctrl Is CheckBox AndAlso CStr(types.Item(key)).ToLower = "boolean" Then
+                    DirectCast(ctrl, CheckBox).Checked = False
+                ElseIf TypeOf ctrl Is RadioButton AndAlso CStr(types.Item(key)).ToLower = "boolean" Then
+                    DirectCast(ctrl, RadioButton).Checked = False
+                Else
+                    ctrl.Text = ""
+                End If
             Catch ex As Exception
                 MsgBox("Error:" & ex.Message)
             End Try
@@ -109,17 +115,17 @@ Public Class DataBinder
         For Each key As String In binds.Keys
             Try
                 Dim ctrl As Control = CType(binds.Item(key), Control)
-                Dim s As String = dr.Item(key)
+                Dim s As String = If(dr.IsNull(key), "", CStr(dr.Item(key)))
                 Select Case CStr(types.Item(key)).ToLower
                     Case "boolean"
                         ' The match is on the exact type name, so subclasses of CheckBox or
                         ' RadioButton are left unchanged.
                         If ctrl.GetType().Name = "CheckBox" Then
                             Dim chk As CheckBox = DirectCast(ctrl, CheckBox)
-                            chk.Checked = CBool(s)
+                            chk.Checked = s <> "" AndAlso CBool(s)
                         ElseIf ctrl.GetType().Name = "RadioButton" Then
                             Dim rad As RadioButton = DirectCast(ctrl, RadioButton)
-                            rad.Checked = CBool(s)
+                            rad.Checked = s <> "" AndAlso CBool(s)
                         End If
                     Case Else
                         ' Mono's DateTimePicker.Text takes only its own display format, so a date goes in
@@ -142,21 +148,21 @@ Public Class DataBinder
             Try
                 Select Case CStr(types.Item(key)).ToLower
                     Case "text"
-                        If dr.Item(key) <> binds.Item(key).text Then
+                        If dr.IsNull(key) OrElse dr.Item(key) <> binds.Item(key).text Then
                             dr.Item(key) = binds.Item(key).Text
                         End If
                     Case "value"
-                        If dr.Item(key) <> binds.Item(key).value Then
+                        If dr.IsNull(key) OrElse dr.Item(key) <> binds.Item(key).value Then
                             dr.Item(key) = binds.Item(key).value
 
                         End If
                     Case "num"
                         ' Val turns non-numeric text into 0.
-                        If dr.Item(key) <> Val(binds.Item(key).text) Then
+                        If dr.IsNull(key) OrElse dr.Item(key) <> Val(binds.Item(key).text) Then
                             dr.Item(key) = Val(binds.Item(key).Text)
                         End If
                     Case "boolean"
-                        If dr.Item(key) <> binds.Item(key).Checked Then
+                        If dr.IsNull(key) OrElse dr.Item(key) <> binds.Item(key).Checked Then
                             dr.Item(key) = binds.Item(key).Checked
                         End If
                 End Select
