@@ -39,6 +39,8 @@ Public Class NewTaskPanel
             ElseIf p.Name = "Label2" Then
             Else
                 Me.Controls.Remove(p)
+                RemoveHandler p.OnButtonClick, AddressOf ButtonClicked
+                p.Dispose()
             End If
         Next
         panels.Clear()
