@@ -56,6 +56,8 @@ Public Class OldComboBox
     ''' </summary>
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
 
+        MyBase.OnLeave(e)
+
         If AutoComplete = False Then
             Return
         End If
@@ -196,6 +198,7 @@ Public Class OldComboBox
     End Sub
 
     Protected Overrides Sub OnSelectedIndexChanged(ByVal e As System.EventArgs)
+        MyBase.OnSelectedIndexChanged(e)
         lastKey = Nothing
         OnTextChanged(e)
     End Sub
@@ -236,7 +239,7 @@ Public Class OldComboBox
     <Bindable(True), _
      Browsable(True), _
      Category("Autocomplete"), _
-     DefaultValue("True")> _
+     DefaultValue("")> _
     Public Property NoMatchFoundText() As String
         Get
             Return sNoMatchText
