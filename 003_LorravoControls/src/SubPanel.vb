@@ -264,7 +264,7 @@ Public Class SubPanel
     ''' </summary>
     Public Function GetControlValue(ByVal name As String)
 
-        If newControlNames.Contains(name) Then
+        If newControls.ContainsKey(name) Then
             Dim newC As Control
             newC = newControls(name)
             ' The match is on the exact type name, so a subclass of TextBox or ComboBox falls to
