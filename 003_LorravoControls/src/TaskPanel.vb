@@ -363,7 +363,7 @@ Public Class TaskPanel
                             Case "text"
                                 .Add("@" & sqlString & sqlIndex, c.Text)
                             Case "sdate"
-                                .Add("@" & sqlString & sqlIndex, c.Text)
+                                .Add("@" & sqlString & sqlIndex, CType(c, DateTimePicker).Value.Date)
                             Case "edate"
                                 ' Passes the day after the picked date, so a pick of 5 March sends
                                 ' midnight of 6 March.
@@ -401,7 +401,7 @@ Public Class TaskPanel
                     lvSearchResults.Items.Add(lvi)
                     i = i + 1
 
-                    If i > 1000 Then
+                    If i >= 1000 AndAlso i < dtSearchResults.Rows.Count Then
                         MsgBox("Only the first 1000 search results were returned.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information)
                         Exit For
                     End If
@@ -472,10 +472,11 @@ Public Class TaskPanel
             Catch ex As Exception
                 Cursor.Current = currentCursor
                 MsgBox("There was an error while loading a record: " & ex.Message)
+                Exit Sub
             End Try
         End If
 
-        ' Raised even after a load error, with whatever row the binding currently points at.
+        ' Raised with whatever row the binding currently points at; a load error returns first.
         RaiseEvent RecordSelected(CType(Me.BindingContext(dt).Current, DataRowView).Row)
 
         Cursor.Current = currentCursor
