@@ -51,10 +51,14 @@ Public Class TextBox
     Private Sub TextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If bIsNumeric Then
             Dim KeyStr As String = CStr(e.KeyData)
-            ' The check only shows a message; e.Handled is never set, so the key still reaches
+            If e.KeyCode >= System.Windows.Forms.Keys.A AndAlso e.KeyCode <= System.Windows.Forms.Keys.Z AndAlso Not e.Control AndAlso Not e.Alt Then
+                KeyStr = e.KeyCode.ToString()
+            End If
+            ' The check shows a message and suppresses the key so it does not reach
             ' the box.
             If Val(KeyStr) = 0 And KeyStr <> "0" And KeyStr <> "." And KeyStr <> "," Then
                 If bIsCurrency = False Or (bIsCurrency And KeyStr <> "$") Then
+                    e.SuppressKeyPress = True
                     MsgBox("This is not a valid number.", MsgBoxStyle.Exclamation)
                 End If
             End If
@@ -111,14 +115,14 @@ Public Class TextBox
 
     Private Function IsValid(ByVal contents As String) As Boolean
         Try
-            Dim rgx As New Regex(RegularExpression)
+            Dim rgx As New Regex("\A(?:" & RegularExpression & ")\z")
             ' Only the first line is checked; for "12" & vbCrLf & "abc" just "12" is matched.
             If contents.IndexOf(vbCrLf) >= 0 Then
                 contents = contents.Substring(0, contents.IndexOf(vbCrLf))
             End If
             Dim m As Match = rgx.Match(contents)
-            ' The first match must span the whole text, so "\d+" fails on "12a". Alternation
-            ' takes the leftmost branch: "a|ab" fails on "ab".
+            ' The match must span the whole text, so "\d+" fails on "12a". Alternation
+            ' tries every branch against the whole text: "a|ab" accepts "ab".
             If m.Success AndAlso m.Index = 0 AndAlso m.Length = contents.Length Then
                 Return True
             Else
