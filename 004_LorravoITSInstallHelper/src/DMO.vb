@@ -23,6 +23,7 @@ Public Class DMO
             ' Sets the instance to start with Windows, so later runs find it already up.
             SQLServer.Registry.AutostartServer = True
         Catch ex As Exception
+            ReleaseServer(SQLServer)
             Throw New Exception(("Exception in DMO while starting server: " & ex.Message))
         End Try
         Try
@@ -30,13 +31,23 @@ Public Class DMO
             ' with an error, so a stopped or paused server fails here instead of looping.
             Do While (SQLServer.Status <> SQLDMO_SVCSTATUS_TYPE.SQLDMOSvc_Running)
                 System.Threading.Thread.Sleep(1000)
-                If SQLServer.Status <> SQLDMO_SVCSTATUS_TYPE.SQLDMOSvc_Starting Then
+                If SQLServer.Status <> SQLDMO_SVCSTATUS_TYPE.SQLDMOSvc_Starting AndAlso SQLServer.Status <> SQLDMO_SVCSTATUS_TYPE.SQLDMOSvc_Running Then
                     Throw New Exception(("SQL server is not starting.  Status is " & SQLServer.Status))
                 End If
             Loop
         Catch ex As Exception
             Throw New Exception(("Exception in DMO while waiting for server to start: " & ex.Message))
+        Finally
+            ReleaseServer(SQLServer)
         End Try
+    End Sub
+
+    Private Shared Sub ReleaseServer(ByVal server As SQLDMO.SQLServer)
+        Try
+            server.DisConnect()
+        Catch
+        End Try
+        If Runtime.InteropServices.Marshal.IsComObject(server) Then Runtime.InteropServices.Marshal.ReleaseComObject(server)
     End Sub
 
     Public Shared Sub StopServer(ByVal serverName As String)

@@ -30,6 +30,10 @@ Public Class SQLServer
         If Not Answers() Then Throw New Exception("[SQL-DMO]Cannot connect to server " & ServerName)
     End Sub
 
+    ' Each call above opens and closes its own connection, so there is none left to close.
+    Public Sub DisConnect()
+    End Sub
+
     Public Sub Shutdown(Optional ByVal Wait As Boolean = True)
         Script("stop")
     End Sub
