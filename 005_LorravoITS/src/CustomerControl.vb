@@ -191,8 +191,9 @@ Public Class CustomerControl
     End Sub
 
     Private Sub btnManualInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnManualInvoice.Click
-        Dim invoiceForm As New frmNewManualInvoice(db, item)
-        invoiceForm.ShowDialog()
+        Using invoiceForm As New frmNewManualInvoice(db, item)
+            invoiceForm.ShowDialog()
+        End Using
 
     End Sub
 
