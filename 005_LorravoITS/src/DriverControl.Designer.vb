@@ -136,7 +136,7 @@ Partial Class DriverControl
         Me.tbBrokerPercent.IsCurrency = False
         Me.tbBrokerPercent.IsNumeric = False
         Me.tbBrokerPercent.Location = New System.Drawing.Point(136, 96)
-        Me.tbBrokerPercent.MaxLength = 1
+        Me.tbBrokerPercent.MaxLength = 25
         Me.tbBrokerPercent.Name = "tbBrokerPercent"
         Me.tbBrokerPercent.RegularExpression = ".*"
         Me.tbBrokerPercent.Size = New System.Drawing.Size(32, 20)
