@@ -125,6 +125,7 @@ Partial Class PaymentControl
             ' Refresh the information about the receipt
             RefreshBalances()
         Catch ex As System.Exception
+            StopBusy()
             Throw New Exception("Exception in PaymentControl.RefreshInvoices", ex)
         End Try
         StopBusy()
@@ -256,9 +257,9 @@ Partial Class PaymentControl
 
         '' First block out all visibility, and then set, enable or disable the widgets that we need.
         If lvCustomerInvoices.SelectedItems.Count = 0 Then
-            ' Popup assumes right-clicking selects an item first; an empty selection is treated as
-            ' an error.
-            Throw New Exception("No item selected during popup.  This should not happen.")
+            ' With no item selected the menu is left empty, so nothing is shown.
+            menuInvoice.MenuItems.Clear()
+            Exit Sub
         End If
         ' The menu is rebuilt on every popup, so items from the previous selection must be cleared
         ' first.
@@ -379,6 +380,8 @@ Partial Class PaymentControl
             StopBusy()
         Catch ex As System.Exception
             db.RollbackTransaction()
+            StopBusy()
+            MsgBox("The payment could not be deleted. " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
         RefreshControl()
     End Sub
