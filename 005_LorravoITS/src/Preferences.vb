@@ -46,9 +46,10 @@ Public Class Preferences
             UseBidScreen = localKey.GetValue("UseBidScreen", 0)
             Ticket_FromIsPit = localKey.GetValue("Ticket_FromIsPit", False)
             Ticket_ToIsPit = localKey.GetValue("Ticket_ToIsPit", False)
-            Ticket_EnterDriverPay = localKey.GetValue("Ticket_EnterDriverPay", False)
+            Ticket_EnterDriverPay = localKey.GetValue("Ticket_EnterDriverPay", True)
             QuickBooksFileName = localKey.GetValue("QuickBooksFileName", "")
             BetaSoftwareMode = localKey.GetValue("BetaSoftwareMode", False)
+            localKey.Close()
 
         Catch ex As Exception
             Throw New Exception("Exception in Preferences.Load()", ex)
@@ -72,6 +73,7 @@ Public Class Preferences
             localKey.SetValue("Ticket_EnterDriverPay", Ticket_EnterDriverPay)
             localKey.SetValue("QuickBooksFileName", QuickBooksFileName)
             localKey.SetValue("BetaSoftwareMode", BetaSoftwareMode)
+            localKey.Close()
         Catch ex As Exception
             Throw New Exception("Exception in Preferences.Save()", ex)
         End Try

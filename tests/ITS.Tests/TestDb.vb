@@ -40,6 +40,8 @@ Module TestDb
         Try
             f.Show()
         Finally
+            ' The start closes the key after reading it, and Mono's close ends every handle on that key.
+            key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\Lorravo\ITS")
             If was Is Nothing Then key.DeleteValue("DatabaseName") Else key.SetValue("DatabaseName", was)
         End Try
         Return f
