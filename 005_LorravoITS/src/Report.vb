@@ -42,17 +42,20 @@ Public Class Report
             cmdConfig = New SqlClient.SqlCommand(Sql, cn)
             ' Only the first tblConfig row supplies the company header.
             rs = cmdConfig.ExecuteReader()
-            rs.Read()
-            Name = rs("TitleOfCompany")
-            Address = rs("Address1")
-            ' Address2 is skipped when empty, giving "Address1, CityStateZip" instead of
-            ' "Address1, Address2, CityStateZip".
-            If rs("Address2") <> "" Then
-                Address = Address & ", " & rs("Address2")
-            End If
-            Address = Address & ", " & rs("CityStateZip")
-            Website = rs("Website")
-            rs.Close()
+            Try
+                rs.Read()
+                Name = rs("TitleOfCompany")
+                Address = rs("Address1")
+                ' Address2 is skipped when empty, giving "Address1, CityStateZip" instead of
+                ' "Address1, Address2, CityStateZip".
+                If rs("Address2") <> "" Then
+                    Address = Address & ", " & rs("Address2")
+                End If
+                Address = Address & ", " & rs("CityStateZip")
+                Website = rs("Website")
+            Finally
+                rs.Close()
+            End Try
 
             'CompanyName
             paramField = paramFields("CompanyName")
@@ -84,6 +87,12 @@ Public Class Report
             Sql = "SELECT * FROM tblTicket WHERE Ticket_ID=" & ticketID.ToString
             da = New SqlClient.SqlDataAdapter(Sql, cn)
             da.Fill(ds.tblTicket)
+            If ds.tblTicket.Rows.Count() = 0 Then
+                MsgBox("No ticket was found.  Contact Lorravo Technical support", MsgBoxStyle.Exclamation)
+                rptDoc.Close()
+                rptDoc.Dispose()
+                Exit Sub
+            End If
 
             Sql = "SELECT * FROM tblDriver WHERE Driver_ID=@Driver_ID;"
             da = New SqlClient.SqlDataAdapter(Sql, cn)
@@ -136,6 +145,8 @@ Public Class Report
                 rptDoc.PrintOptions.PrinterName = New System.Drawing.Printing.PrintDocument().PrinterSettings.PrinterName
                 ' One copy, collated; page range 0 to 0 prints every page.
                 rptDoc.PrintToPrinter(1, True, 0, 0)
+                rptDoc.Close()
+                rptDoc.Dispose()
             Else
                 Dim viewer As frmReportViewer
                 viewer = New frmReportViewer
@@ -149,8 +160,9 @@ Public Class Report
         Catch ex As Exception
             ' The original exception is kept as InnerException.
             Throw New Exception("Exception while processing report.", ex)
+        Finally
+            Common.StopBusy()
         End Try
-        Common.StopBusy()
 
     End Sub
 

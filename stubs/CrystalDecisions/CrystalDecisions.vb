@@ -54,6 +54,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
     End Class
 
     Public Class ReportDocument
+        Implements IDisposable
         Public ReadOnly Property DataDefinition As New DataDefinition
         Public ReadOnly Property PrintOptions As New PrintOptions
         Public ReadOnly Property SummaryInfo As New SummaryInfo
@@ -71,6 +72,13 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Dim file As String = Path.Combine(Path.GetTempPath(), Me.GetType().Name & "-" & Now.ToString("yyyyMMdd-HHmmss-fff") & ".txt")
             IO.File.WriteAllText(file, "Printer: " & PrintOptions.PrinterName & ", copies: " & nCopies & vbCrLf & ToText())
             Console.WriteLine("Report printed to " & file)
+        End Sub
+
+        ' The engine frees its print job here; the stand-in holds none.
+        Public Sub Close()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
 
         ' The report as plain text: title, parameter values, then each table's columns and rows.
