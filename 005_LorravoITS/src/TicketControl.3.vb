@@ -233,23 +233,33 @@ Partial Public Class TicketControl
     End Sub
 
     Private Sub UpdateControlFromSource()
-        ' The controls are written only when customer, bid, ticket, material and driver are all
-        ' set. If any lookup came back as Nothing, every field keeps what it showed before.
-        If Me.customer Is Nothing Then
-        ElseIf Me.bid Is Nothing Then
-        ElseIf Me.ticket Is Nothing Then
-        ElseIf Me.material Is Nothing Then
-        ElseIf Me.driver Is Nothing Then
+        ' The controls are written whenever a ticket is set. A customer, bid, material or driver
+        ' lookup that came back as Nothing leaves its own field empty.
+        If Me.ticket Is Nothing Then
         Else
-            Me.cbCustomerName.Text = Me.customer.Company
+            If Me.customer Is Nothing Then
+                Me.cbCustomerName.SelectedIndex = -1
+                Me.cbCustomerName.Text = ""
+            Else
+                Me.cbCustomerName.Text = Me.customer.Company
+            End If
             Me.dtpDate.Value = Me.ticket.JobDate
-            Me.tbPONum.Text = Me.bid.PONum
+            If Me.bid Is Nothing Then
+                Me.tbPONum.Text = ""
+            Else
+                Me.tbPONum.Text = Me.bid.PONum
+            End If
             Me.cbFrom.Text = Me.ticket.FromLocation
             Me.cbTo.Text = Me.ticket.ToLocation
             Me.tbFromTicket.Text = CStr(Me.ticket.Load_TimeTicketNum)
             Me.tbToTicket.Text = CStr(Me.ticket.ShipperNum)
 
-            Me.cbMaterial.Text = Me.material.Material
+            If Me.material Is Nothing Then
+                Me.cbMaterial.SelectedIndex = -1
+                Me.cbMaterial.Text = ""
+            Else
+                Me.cbMaterial.Text = Me.material.Material
+            End If
             Me.tbMaterialQty.Value = Me.ticket.MaterialQty
             Me.tbMaterialRate.Value = Me.ticket.MaterialRate
             Me.cbMaterialUnit.Text = Me.ticket.MaterialRateUnit
@@ -263,7 +273,12 @@ Partial Public Class TicketControl
             Me.tbTruckingCharge.Value = Me.ticket.TruckingTotal
             Me.cbTaxTrucking.Checked = Me.ticket.IsTruckingTaxed1
 
-            Me.cbDriverName.Text = Me.driver.LastName & ", " & Me.driver.FirstName
+            If Me.driver Is Nothing Then
+                Me.cbDriverName.SelectedIndex = -1
+                Me.cbDriverName.Text = ""
+            Else
+                Me.cbDriverName.Text = Me.driver.LastName & ", " & Me.driver.FirstName
+            End If
             Me.tbDriverHours.Value = Me.ticket.PayrollHours
             Me.tbDriverHourlyRate.Value = Me.ticket.DriverHourlyRate
             ' The ticket stores the percent as a fraction (UpdateSourceFromControl divides by 100),
