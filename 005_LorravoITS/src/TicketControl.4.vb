@@ -326,7 +326,6 @@ Partial Public Class TicketControl
             If _IsNewObject Then
                 If _BidIsNew Then
                     db.tblBidCollection.Insert(bid)
-                    _BidIsNew = False
                 End If
 
                 ' The detail and the ticket both take bid.Bid_ID, so they must read it after
@@ -337,9 +336,8 @@ Partial Public Class TicketControl
                 db.tblBid_DetailCollection.Insert(bidDetail)
                 db.tblTicketCollection.Insert(ticket)
 
-                ' Cleared only after all three inserts, so the next save of this ticket goes
-                ' through the update branch.
-                _IsNewObject = False
+                ' The new flags are cleared only after the commit below, so the next save of
+                ' this ticket goes through the update branch.
             Else
                 db.tblBidCollection.Update(bid)
                 db.tblBid_DetailCollection.Update(bidDetail)
@@ -349,6 +347,10 @@ Partial Public Class TicketControl
             ' Bid, detail and ticket are committed together; if any insert or update throws,
             ' the catch rolls all of them back.
             db.CommitTransaction()
+            If _IsNewObject Then
+                _BidIsNew = False
+                _IsNewObject = False
+            End If
             ' Cleared only after a successful commit, so a failed save still reports pending
             ' changes.
             _HasChanges = False
