@@ -43,14 +43,14 @@ Partial Public Class TicketControl
 
             tbTotal.Value = tbSubtotal.Value + tbTax1.Value + tbTax2.Value
 
-            ' Hourly and percentage pay are added together whenever each value is above zero. The
-            ' pay-type checkboxes only enable their input boxes and are not read here.
+            ' Hourly and percentage pay are each added only while their pay-type checkbox is
+            ' checked and the value is above zero.
             Dim nDEarn As Decimal = 0
-            If tbDriverHourlyRate.Value > 0 Then
+            If cbDriverPayHourly.Checked AndAlso tbDriverHourlyRate.Value > 0 Then
                 nDEarn = nDEarn + (tbDriverHourlyRate.Value * tbDriverHours.Value)
             End If
 
-            If tbDriverTruckingPercent.Value > 0 Then
+            If cbDriverPayPercentOfTrucking.Checked AndAlso tbDriverTruckingPercent.Value > 0 Then
                 ' Percent is a whole number divided by 100, so 25 on a 400.00 trucking charge adds
                 ' 100.00. Taxes, by contrast, are fractions used as multipliers.
                 nDEarn = nDEarn + ((tbTruckingCharge.Value * tbDriverTruckingPercent.Value) / 100)
@@ -393,6 +393,7 @@ Partial Public Class TicketControl
                 Dim dlg As frmCustomer = New frmCustomer(db, custNew)
                 ' Deal with dialog result 
                 Dim r As DialogResult = dlg.ShowDialog()
+                dlg.Dispose()
                 If r = Windows.Forms.DialogResult.OK Then
                     ' The row is inserted only after the dialog returns OK. Cancel leaves nothing
                     ' in the database or the list.
@@ -419,16 +420,16 @@ Partial Public Class TicketControl
     Private Sub cbFrom_MatchNotMade(ByVal text As String) Handles cbFrom.MatchNotMade
         Try
             If text = "" Then Exit Sub
+            ' An unknown location is only offered as a new pit while From-is-pit is checked.
+            ' Otherwise it stays plain text.
+            If cbFromIsPit.Checked = False Then Exit Sub
+
             ' The From and To boxes share one last-prompted name. A name already offered in either
             ' box is not offered again in the other.
             If text = sPromptAddLastLocationName Then Exit Sub
             ' The name is recorded before asking, so answering No does not bring the same prompt
             ' back on the next unmatched event.
             sPromptAddLastLocationName = text
-
-            ' An unknown location is only offered as a new pit while From-is-pit is checked.
-            ' Otherwise it stays plain text.
-            If cbFromIsPit.Checked = False Then Exit Sub
 
             Dim nAns As MsgBoxResult = MsgBox("This pit does not exist.  Would you like to add a new pit?  If you choose no, then this location will not be considered a pit.", MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
             If nAns = MsgBoxResult.Yes Then
@@ -444,6 +445,7 @@ Partial Public Class TicketControl
                 Dim dlg As frmLocation = New frmLocation(db, pitNew)
                 ' Deal with dialog result 
                 Dim r As DialogResult = dlg.ShowDialog()
+                dlg.Dispose()
                 If r = Windows.Forms.DialogResult.OK Then
                     db.tblPitCollection.Insert(pitNew)
                     Dim cInsert As New ComplexItem(pitNew.PitName, pitNew.Pit_ID, pitNew)
@@ -468,11 +470,10 @@ Partial Public Class TicketControl
     Private Sub cbTo_MatchNotMade(ByVal text As String) Handles cbTo.MatchNotMade
         Try
             If text = "" Then Exit Sub
-            If text = sPromptAddLastLocationName Then Exit Sub
-            sPromptAddLastLocationName = text
-
             ' Only prompts while To-is-pit is checked.
             If cbToIsPit.Checked = False Then Exit Sub
+            If text = sPromptAddLastLocationName Then Exit Sub
+            sPromptAddLastLocationName = text
 
             Dim nAns As MsgBoxResult = MsgBox("This pit does not exist.  Would you like to add a new pit?  If you choose no, then this location will not be considered a pit.", MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
             If nAns = MsgBoxResult.Yes Then
@@ -488,6 +489,7 @@ Partial Public Class TicketControl
                 Dim dlg As frmLocation = New frmLocation(db, pitNew)
                 ' Deal with dialog result 
                 Dim r As DialogResult = dlg.ShowDialog()
+                dlg.Dispose()
                 If r = Windows.Forms.DialogResult.OK Then
                     db.tblPitCollection.Insert(pitNew)
                     Dim cInsert As New ComplexItem(pitNew.PitName, pitNew.Pit_ID, pitNew)
@@ -565,6 +567,7 @@ Partial Public Class TicketControl
                 Dim dlg As frmDriver = New frmDriver(db, d)
                 ' Deal with dialog result 
                 Dim r As DialogResult = dlg.ShowDialog()
+                dlg.Dispose()
                 If r = Windows.Forms.DialogResult.OK Then
                     db.tblDriverCollection.Insert(d)
                     ' The new driver is listed as "LastName, FirstName", using whatever the dialog
@@ -643,6 +646,7 @@ Partial Public Class TicketControl
 
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         Dim keyValue As Object = 0
+        MyBase.OnKeyDown(e)
     End Sub
 #End Region
 

@@ -41,8 +41,8 @@ Public Class TicketTests
         Return c
     End Function
 
-    ' Material 20 x 12.50, trucking 4 x 100; Tax1 is a multiplier on the taxed parts; driver pay adds
-    ' hours x hourly rate and the trucking percent, whichever boxes are checked.
+    ' Material 20 x 12.50, trucking 4 x 100; Tax1 is a multiplier on the taxed parts; driver pay counts
+    ' only the checked pay type: 25 % of the trucking, not the unchecked 8 hours x 10.
     <Fact>
     Public Sub RefreshChargesTotalsTaxAndDriverPay()
         Dim c As New TicketControl
@@ -57,10 +57,11 @@ Public Class TicketTests
         c.tbDriverTruckingPercent.Value = 25
         c.tbDriverHours.Value = 8
         c.tbDriverHourlyRate.Value = 10
+        c.cbDriverPayPercentOfTrucking.Checked = True
         Assert.Equal(650D, CDec(c.tbSubtotal.Value))
         Assert.Equal(12.5D, CDec(c.tbTax1.Value))
         Assert.Equal(662.5D, CDec(c.tbTotal.Value))
-        Assert.Equal(180D, CDec(c.tbGrossDriverEarnings.Value))
+        Assert.Equal(100D, CDec(c.tbGrossDriverEarnings.Value))
     End Sub
 
     ' Saved through UpdateDatabase (bid, detail and ticket), then loaded into a new control: the 25 % driver
