@@ -94,6 +94,7 @@ Public Class frmBackup
 
     Private Sub btnViewSchedule_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles btnShowViewSchedule.LinkClicked
 
+        Dim reader As SqlClient.SqlDataReader = Nothing
         Try
 
             lvBackups.Items.Clear()
@@ -104,7 +105,6 @@ Public Class frmBackup
             ssql = "EXEC msdb..sp_help_job;"
             Dim cmd As New SqlClient.SqlCommand(ssql, Connection)
 
-            Dim reader As SqlClient.SqlDataReader
             reader = cmd.ExecuteReader
 
             While reader.Read
@@ -129,6 +129,7 @@ Public Class frmBackup
 
             reader.Close()
         Catch ex As Exception
+            If Not reader Is Nothing Then If Not reader.IsClosed Then reader.Close()
             Throw New Exception("Exception in btnViewSchedule_LinkClicked")
         End Try
 
@@ -551,8 +552,9 @@ Public Class frmBackup
                 If hostnames <> "" Then
                     Dim button As MsgBoxResult = MsgBox("There are currently other users using Intelligent Trucking Solution, or else the Intelligent Trucking Solution server is open.  Please have all other users exit out of the program and then hit retry to try again.  If you continue to receive this error, then please restart the computer.  The following computers are still connected: " + hostnames + ".", MsgBoxStyle.RetryCancel Or MsgBoxStyle.Question)
                     If button = MsgBoxResult.Cancel Then
-                        ' Cancel returns to the application database and leaves without restoring.
+                        ' Cancel returns to the application database, restarts the server and leaves without restoring.
                         SetActiveDatabase(databaseName)
+                        StartProcess(IO.Path.Combine(Application.StartupPath, "ITS Server.exe"))
                         Exit Sub
                     End If
                 Else
@@ -564,6 +566,8 @@ Public Class frmBackup
             LogError(New Exception("Exception in RestoreDatabase while checking for connected users.", ex))
             MsgBox("The database was NOT restored successfully.", MsgBoxStyle.Critical)
             SetActiveDatabase(databaseName)
+            StartProcess(IO.Path.Combine(Application.StartupPath, "ITS Server.exe"))
+            Exit Sub
         Finally
             If Not reader Is Nothing Then If Not reader.IsClosed Then reader.Close()
         End Try
@@ -622,13 +626,10 @@ Public Class frmBackup
         Dim ssqldate As String = sqlDate.Split(" ")(0)
         Dim ssqltime As String = sqlDate.Split(" ")(1)
 
-        ' Times before 01:00 have fewer than 5 digits (00:45:00 is 4500) and come back as the raw
-        ' string.
+        ' Times before 01:00 have fewer than 5 digits (00:45:00 is 4500) and are padded to six
+        ' digits as well.
         If ssqldate.Length < 8 Then Return sqlDate
-        If ssqltime.Length < 5 Then Return sqlDate
-        If ssqltime.Length = 5 Then
-            ssqltime = "0" & ssqltime
-        End If
+        ssqltime = ssqltime.PadLeft(6, "0"c)
 
         Dim strResult As String = ""
 
