@@ -31,11 +31,13 @@ Public Class frmDriver
 			If ccItem.IsValid() Then
 				Common.StartBusy()
 
-				' If Update throws, StopBusy and Close are skipped and the wrapped exception
+				' If Update throws, Close is skipped and the wrapped exception
 				' leaves the dialog open.
-				db.tblDriverCollection.Update(item)
-
-				Common.StopBusy()
+				Try
+					db.tblDriverCollection.Update(item)
+				Finally
+					Common.StopBusy()
+				End Try
 
 				Me.DialogResult = DialogResult.OK
 				Me.Close()
