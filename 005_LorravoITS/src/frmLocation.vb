@@ -31,11 +31,13 @@ Public Class frmLocation
 			If ccItem.IsValid() Then
 				Common.StartBusy()
 
-				' If Update throws, StopBusy and Close are skipped and the wrapped exception
+				' If Update throws, Close is skipped and the wrapped exception
 				' leaves the dialog open.
-				db.tblPitCollection.Update(item)
-
-				Common.StopBusy()
+				Try
+					db.tblPitCollection.Update(item)
+				Finally
+					Common.StopBusy()
+				End Try
 
 				Me.DialogResult = DialogResult.OK
 				Me.Close()
