@@ -365,7 +365,7 @@ Partial Public Class frmMain
         ' Holds the finished splash for one second on the UI thread. The form does not respond
         ' during that time.
         System.Threading.Thread.Sleep(1000)
-        fLoad.Hide()
+        fLoad.Close()
 
         ' The cursor is restored only on this path. An exception earlier leaves the wait
         ' cursor and the splash in place.
