@@ -270,8 +270,13 @@ Partial Public Class frmMain
 
             Dim ticket As Lorravo.ITS.ITSDB.tblTicketRow = ccTicket.SelectedObject
             ' Invoiced tickets are locked, and this leaves without calling UpdateDatabase.
-            If ticket.Invoiced Then
+            If ticket Is Nothing Then
+                MsgBox("There is no currently selected ticket to save.")
+                Common.StopBusy()
+                Exit Sub
+            ElseIf ticket.Invoiced Then
                 MsgBox("This ticket has already been invoiced, and as a result it cannot be changed.", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical)
+                Common.StopBusy()
                 Exit Sub
             Else
                 ' UpdateDatabase reports success as a Boolean, and each outcome gets its own
@@ -311,11 +316,14 @@ Partial Public Class frmMain
             ' leaves the ticket untouched.
             If ticket Is Nothing Then
                 MsgBox("There is no currently selected ticket to delete.")
+                Common.StopBusy()
                 Exit Sub
             ElseIf ticket.Invoiced Then
                 MsgBox("This ticket already been invoiced.  As a result, it cannot be deleted.", MsgBoxStyle.Information)
+                Common.StopBusy()
                 Exit Sub
             ElseIf MsgBox("Are you sure you want to delete this ticket?.", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+                Common.StopBusy()
                 Exit Sub
             End If
 
@@ -396,9 +404,9 @@ Partial Public Class frmMain
                 ' present in dsCompanies.
                 item.SubItems.Add(CStr(dsCompanies.tblCust.Rows.Find(row("Company_ID"))("Company")))
                 intCounter += 1
-                ' The count is checked after the item is added, so the message appears with 101
-                ' items listed.
-                If intCounter > 100 Then
+                ' The count is checked after the item is added, so the message appears with 100
+                ' items listed when more rows remain.
+                If intCounter >= 100 AndAlso intCounter < dt.Rows.Count Then
                     MsgBox("Only the first 100 search results were returned.", MsgBoxStyle.Information)
                     Exit For
                 End If
@@ -481,7 +489,9 @@ Partial Public Class frmMain
             Common.StartBusy()
 
             RefreshReceiptPanel()
-        Catch
+        Catch ex As Exception
+            Common.StopBusy()
+            Throw New Exception("Error while loading the receipt", ex)
         End Try
 
         Common.StopBusy()
@@ -495,7 +505,7 @@ Partial Public Class frmMain
             Common.StopBusy()
             InitReceiptPanel(Nothing, Nothing) ' Refresh the page
         Catch ex As Exception
-            trans.Rollback()
+            If Not trans Is Nothing Then trans.Rollback()
             Throw New Exception("Error while applying the payment", ex)
         End Try
     End Sub
