@@ -129,6 +129,7 @@ Partial Public Class frmMain
             Me.hasChanges = False
             Me.lblInvoiceCover.Visible = False
         Catch ex As Exception
+            Common.StopBusy()
             Throw New Exception("Error while loading invoice:", ex)
         End Try
     End Sub
@@ -182,6 +183,12 @@ Partial Public Class frmMain
                 .Columns.Add("Bid Date", -2, HorizontalAlignment.Left)
             End With
             For Each inv As DataRow In tbl.Rows
+                ' The count is checked before the row is added. The loop stops once 100 rows
+                ' have been added and more remain, and the user is told the results were cut.
+                If weekNum >= 100 Then
+                    MsgBox("Only the first 100 search results were returned.", MsgBoxStyle.Information)
+                    Exit For
+                End If
                 ' Rows.Find needs a primary key on tblCust. If Company_ID has no match, Find
                 ' returns Nothing and the indexer throws.
                 Dim lvi As ListViewItem = lv.Items.Add(CType(Me.dsCompanies.tblCust.Rows.Find(inv("Company_ID"))("Company"), String))
@@ -189,12 +196,6 @@ Partial Public Class frmMain
                 lvi.Tag = inv("InvoiceNum")
                 lvi.SubItems.Add(CType(inv("InvoiceDate"), String))
                 weekNum += 1
-                ' The row is added before the count is checked. The loop stops once more than 100
-                ' rows have been added, and the user is told the results were cut.
-                If weekNum > 100 Then
-                    MsgBox("Only the first 100 search results were returned.", MsgBoxStyle.Information)
-                    Exit For
-                End If
             Next
             lv.Sort()
             lv.Refresh()
