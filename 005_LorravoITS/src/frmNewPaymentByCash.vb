@@ -53,6 +53,10 @@ Public Class frmNewPaymentByCash
                         selectedInvoice.AddMaximumPayment(newPayment, Common.GLAccounts.Cash)
                     End If
                 Next
+                If newPayment.UnallocatedPayment > 0 Then
+                    'keep the remainder as overpayment
+                    customer.AddOverpayment(newPayment.UnallocatedPayment, 0)
+                End If
             Else
                 'keep as overpayment
                 customer.AddOverpayment(newPayment.PaymentAmount, 0)
