@@ -340,6 +340,7 @@ Public Class Database
                 serverIP = CType(regkey.GetValue("ServerIP", "127.0.0.1"), String)
                 serverInstance = CType(regkey.GetValue("ServerInstance", "Lorravo"), String)
                 databaseName = CType(regkey.GetValue("DatabaseName", "ITS-Demo"), String)
+                regkey.Close()
             End If
         Finally
             ' This runs even if reading the registry failed, so the key always ends up holding the
@@ -441,6 +442,7 @@ Public Class Database
             regkey.SetValue("ServerIP", serverIP)
             regkey.SetValue("ServerInstance", serverInstance)
             regkey.SetValue("DatabaseName", databaseName)
+            regkey.Close()
             Return True
         Catch ex As Exception
             Throw New Exception("Error while writing to registry", ex)
@@ -457,13 +459,13 @@ Public Class Database
 
     ''' <summary>
     ''' The files come from the fixed install folder and must be named &lt;name&gt;_data.mdf and
-    ''' &lt;name&gt;_log.ldf. The attach fails if those files are missing or the database is already
-    ''' attached.
+    ''' &lt;name&gt;_log.ldf. The attach fails if those files are missing; a database that is already
+    ''' attached is left as it is.
     ''' </summary>
     Private Shared Sub AttachDatabase(ByVal name As String)
         Try
             Dim StrCommand As String = _
-            "EXEC sp_attach_db @dbname = @name, " & _
+            "IF DB_ID(@name) IS NULL EXEC sp_attach_db @dbname = @name, " & _
             "@filename1 = @file1, " & _
             "@filename2 = @file2"
             Dim sc1 As New SqlCommand(StrCommand, Common.Connection)
