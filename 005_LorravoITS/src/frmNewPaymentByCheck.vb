@@ -52,6 +52,9 @@ Public Class frmNewPaymentByCheck
                         newinv.AddMaximumPayment(receipt, Common.GLAccounts.Cash)
                     End If
                 Next
+                If receipt.UnallocatedPayment > 0 Then
+                    currentCustomer.AddOverpayment(receipt.UnallocatedPayment, receipt.CheckNum)
+                End If
             Else
                 currentCustomer.AddOverpayment(receipt.PaymentAmount, receipt.CheckNum)
             End If
