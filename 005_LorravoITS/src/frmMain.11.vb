@@ -401,6 +401,13 @@ Partial Public Class frmMain
             Dim drv As ITSDB.tblDriverRow
             Dim item As System.Windows.Forms.ListViewItem
             For Each drv In db.tblDriverCollection.GetAll
+                ' The list stops growing once 100 drivers are listed and more remain, and the
+                ' user is told the results were cut short.
+                If i >= 100 Then
+                    MsgBox("Only the first 100 search results were returned.", _
+                        MsgBoxStyle.Information)
+                    Exit For
+                End If
                 item = lv.Items. _
                         Add(drv.FirstName)
                 ' The tag holds the primary key, which the selection handler reads back with CInt
@@ -408,14 +415,6 @@ Partial Public Class frmMain
                 item.Tag = drv.Driver_ID
                 item.SubItems.Add(drv.LastName)
                 i += 1
-
-                ' The list stops growing once the count passes 100, and the user is told the
-                ' results were cut short.
-                If i > 100 Then
-                    MsgBox("Only the first 100 search results were returned.", _
-                        MsgBoxStyle.Information)
-                    Exit For
-                End If
             Next
 
             lv.Sort()

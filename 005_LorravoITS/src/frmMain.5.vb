@@ -405,9 +405,9 @@ Partial Public Class frmMain
                 End If
 
                 count += 1
-                ' count is checked after the row is added, so when the cap hits the list already
-                ' holds 101 entries.
-                If count > 100 Then
+                ' count is checked after the row is added, so the message comes with 100 entries
+                ' listed when more rows remain.
+                If count >= 100 AndAlso count < dt.Rows.Count Then
                     MsgBox("Only the first 100 search results were returned.", MsgBoxStyle.Information)
                     Exit For
                 End If

@@ -470,9 +470,9 @@ Partial Public Class frmMain
                     i.Tag = row.Item("Ticket_ID")
                     i.SubItems.Add(CStr(row.Item("JobDate")))
                     returnCount += 1
-                    ' The check comes after the add, so the 101st row is already listed when the
-                    ' loop stops.
-                    If returnCount > 100 Then
+                    ' The check comes after the add, so the loop stops with 100 rows listed when
+                    ' more remain.
+                    If returnCount >= 100 AndAlso returnCount < searchResults.Rows.Count Then
                         MsgBox("Only the first 100 search results were returned.", MsgBoxStyle.Information)
                         Exit For
                     End If

@@ -562,7 +562,7 @@ Partial Public Class frmMain
                 item.Tag = row("Receipt_ID")
                 item.SubItems.Add(CStr(row("CheckNum")))
                 intCounter += 1
-                If intCounter > 100 Then
+                If intCounter >= 100 AndAlso intCounter < dt.Rows.Count Then
                     MsgBox("Only the first 100 search results were returned.", MsgBoxStyle.Information)
                     Exit For
                 End If
