@@ -185,10 +185,12 @@ Partial Class PaymentControl
                 ' a payment is saved.
                 AddHandler pay.AddPaymentByCash, AddressOf frmNewPayment_PaymentByCash
                 pay.ShowDialog(Me)
+                pay.Dispose()
             Case "check"
                 Dim pay As New frmNewPaymentByCheck(db, selectedCustomer)
                 AddHandler pay.AddPaymentByCheck, AddressOf frmNewPayment_PaymentByCheck
                 pay.ShowDialog(Me)
+                pay.Dispose()
             Case Else
                 MsgBox("This payment type is not currently supported.  Please contact Lorravo if you need to use this payment type.")
         End Select
@@ -296,6 +298,7 @@ Partial Class PaymentControl
         Dim pay As New frmNewPaymentFromOverpayment(db, selectedCustomer, myInvoice)
         AddHandler pay.ApplyPaymentToInvoice, AddressOf frmNewPayment_AppliedPaymentToInvoice
         pay.ShowDialog(Me)
+        pay.Dispose()
         ' The list reloads after the dialog closes, whether or not anything was applied.
         RefreshControl()
     End Sub
@@ -305,6 +308,7 @@ Partial Class PaymentControl
         Dim pay As New frmNewPaymentByCredit(db, selectedCustomer, myInvoice)
         AddHandler pay.AppliedCreditToInvoice, AddressOf frmNewPayment_AppliedCreditToInvoice
         pay.ShowDialog(Me)
+        pay.Dispose()
         RefreshControl()
     End Sub
     Protected Sub menuInvoice_Invoice_VoidInvoice_OnClick(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -504,11 +504,13 @@ Partial Public Class frmMain
     Private Sub miTools_Backup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miTools_Backup.Click
         Dim f As New frmBackup
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub miHelp_CheckForUpdates_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miTools_CheckForUpdates.Click
         Dim f As New frmUpdate(license)
         f.ShowDialog()
+        f.Dispose()
     End Sub
 
     Private Sub timerUpdateLicense_Tick(sender As System.Object, e As System.EventArgs) Handles timerUpdateLicense.Tick
