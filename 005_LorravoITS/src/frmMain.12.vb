@@ -550,6 +550,8 @@ Partial Public Class frmMain
             crReport.PrintOptions.PrinterName = oPrintReport.PrinterSettings.PrinterName
             ' One copy, collated; page numbers 0 and 0 print every page.
             crReport.PrintToPrinter(1, True, 0, 0)
+            crReport.Close()
+            crReport.Dispose()
         Else
             ' PREVIEW THE REPORT
             Dim viewer As New frmReportViewer
