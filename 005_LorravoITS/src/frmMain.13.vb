@@ -285,7 +285,7 @@ Partial Public Class frmMain
                     Exit Sub
             End Select
             'We made it.
-            If Not results Is Nothing AndAlso results.IsClosed Then results.Close()
+            If Not results Is Nothing AndAlso Not results.IsClosed Then results.Close()
 
             sql = "UPDATE tblGLJournalEntries SET Exported=1 WHERE TransactionDate BETWEEN @StartDate AND @EndDate"
             c = New SqlClient.SqlCommand(sql, cnTrucking, trans)
@@ -301,8 +301,8 @@ Partial Public Class frmMain
             End If
             trans.Commit()
         Catch ex As Exception
+            If Not results Is Nothing AndAlso Not results.IsClosed Then results.Close()
             trans.Rollback()
-            If Not results Is Nothing AndAlso results.IsClosed Then results.Close()
             Throw ex
         End Try
 

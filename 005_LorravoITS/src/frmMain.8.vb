@@ -74,6 +74,7 @@ Partial Public Class frmMain
 
     'Invoice load function
     Private Sub LoadInvoice(ByVal id As Integer)
+        Dim reader As SqlClient.SqlDataReader = Nothing
         Try
             Common.StartBusy()
             daInvoicesByID.SelectCommand.Parameters("@InvoiceNum").Value = id
@@ -97,7 +98,7 @@ Partial Public Class frmMain
             command.Parameters.Add("@InvoiceNum", id)
             ' cnTrucking is never opened in this method, so it must already be open when an
             ' invoice is loaded.
-            Dim reader As SqlClient.SqlDataReader = command.ExecuteReader
+            reader = command.ExecuteReader
             Dim lvi As ListViewItem
             Me.lvInvoiceTickets.Items.Clear()
             While reader.Read
@@ -129,6 +130,7 @@ Partial Public Class frmMain
             Me.hasChanges = False
             Me.lblInvoiceCover.Visible = False
         Catch ex As Exception
+            If Not reader Is Nothing Then If Not reader.IsClosed Then reader.Close()
             Common.StopBusy()
             Throw New Exception("Error while loading invoice:", ex)
         End Try
