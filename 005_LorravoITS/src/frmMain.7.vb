@@ -388,6 +388,7 @@ Partial Public Class frmMain
             ' search" stays disabled. Zero hits still show an empty results list.
             If dt.Rows.Count = 1 Then
                 ' There was only one search result, so don't show a listing...just the result
+                Common.StopBusy()
                 LoadQuickTicket(CInt(dt.Rows(0)("Ticket_ID")))
                 Exit Sub
             End If
