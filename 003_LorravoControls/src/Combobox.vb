@@ -264,7 +264,7 @@ Public Class ComboBox
     <Category("Autocomplete"), _
     Bindable(True), _
     Browsable(True), _
-    DefaultValue("True")> _
+    DefaultValue("")> _
         Public Property NoMatchFoundText() As String
         Get
             Return sNoMatchText

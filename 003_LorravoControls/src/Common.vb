@@ -131,7 +131,7 @@ Public Class DataBinder
                         ' Mono's DateTimePicker.Text takes only its own display format, so a date goes in
                         ' through Value.
                         If TypeOf ctrl Is DateTimePicker Then
-                            DirectCast(ctrl, DateTimePicker).Value = CDate(dr.Item(key))
+                            If Not dr.IsNull(key) Then DirectCast(ctrl, DateTimePicker).Value = CDate(dr.Item(key))
                         Else
                             ctrl.Text = s
                         End If
