@@ -636,11 +636,20 @@ Public MustInherit Class tblBidCollection_Base
 			row = rows(i)
 			Select Case row.RowState
 				Case DataRowState.Added
-					' The key that Insert assigns goes to the temporary tblBidRow, not back to
-					' the DataRow, which keeps its locally generated Bid_ID. With
+					' The key that Insert assigns goes to the temporary tblBidRow and is then
+					' copied back to the DataRow, replacing its locally generated Bid_ID. With
 					' acceptChanges False the row stays Added, so a later call inserts it
 					' again.
-					Me.Insert(Me.MapRow(row))
+					Dim inserted As tblBidRow = Me.MapRow(row)
+					Me.Insert(inserted)
+					Dim keyColumn As DataColumn = table.Columns(Bid_IDColumnName)
+					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+					keyColumn.ReadOnly = False
+					Try
+						row(keyColumn) = inserted.Bid_ID
+					Finally
+						keyColumn.ReadOnly = wasReadOnly
+					End Try
 					If acceptChanges Then row.AcceptChanges()
 				Case DataRowState.Deleted
 					' A deleted row's current values cannot be read, so the delete is undone
@@ -998,9 +1007,11 @@ Public MustInherit Class tblBidCollection_Base
 		tmp.AllowDBNull = False
 		tmp.ReadOnly = True
 		tmp.Unique = True
-		' AutoIncrement gives rows added to this table local keys starting at 0. These keys
-		' are never sent to the database, because Insert leaves Bid_ID out.
+		' AutoIncrement gives rows added to this table local keys counting down from -1.
+		' These keys are never sent to the database, because Insert leaves Bid_ID out.
 		tmp.AutoIncrement = True
+		tmp.AutoIncrementSeed = -1
+		tmp.AutoIncrementStep = -1
 		tmp = newTable.Columns.Add(Company_IDColumnName, GetType(Integer))
 		tmp.AllowDBNull = False
 		tmp = newTable.Columns.Add(FromLocationColumnName, GetType(String))

@@ -215,9 +215,18 @@ Public MustInherit Class tblBid_DetailCollection_Base
             ' True), and the exception goes to the caller.
             Select Case row.RowState
                 Case DataRowState.Added
-                    ' Insert writes the new key into the object built by MapRow, not into this
-                    ' DataRow, so the row keeps the key value the DataTable gave it.
-                    Me.Insert(Me.MapRow(row))
+                    ' Insert writes the new key into the object built by MapRow, and it is then
+                    ' copied back into this DataRow, replacing the key the DataTable gave it.
+                    Dim inserted As tblBid_DetailRow = Me.MapRow(row)
+                    Me.Insert(inserted)
+                    Dim keyColumn As DataColumn = table.Columns(Me.Bid_Detail_IDColumnName)
+                    Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+                    keyColumn.ReadOnly = False
+                    Try
+                        row(keyColumn) = inserted.Bid_Detail_ID
+                    Finally
+                        keyColumn.ReadOnly = wasReadOnly
+                    End Try
                     If acceptChanges Then row.AcceptChanges
                 Case DataRowState.Deleted
                     ' A deleted row's values cannot be read, so its changes are rolled back just
@@ -645,6 +654,8 @@ Public MustInherit Class tblBid_DetailCollection_Base
         c.ReadOnly = true
         c.Unique = true
         c.AutoIncrement = true
+        c.AutoIncrementSeed = -1
+        c.AutoIncrementStep = -1
 
         c = result.Columns.Add(Me.Bid_IDColumnName, GetType(Integer))
         c.AllowDBNull = false

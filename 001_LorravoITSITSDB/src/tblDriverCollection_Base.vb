@@ -393,9 +393,18 @@ Public MustInherit Class tblDriverCollection_Base
 			Dim row As DataRow = rows(i)
 			Select Case row.RowState
 				Case DataRowState.Added
-					' Insert fills Driver_ID on the tblDriverRow built by MapRow. The DataRow
-					' keeps the local value from the AutoIncrement column.
-					Me.Insert(Me.MapRow(row))
+					' Insert fills Driver_ID on the tblDriverRow built by MapRow, and that value is
+					' then copied back into the DataRow, replacing its local AutoIncrement value.
+					Dim inserted As tblDriverRow = Me.MapRow(row)
+					Me.Insert(inserted)
+					Dim keyColumn As DataColumn = table.Columns(Driver_IDColumnName)
+					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+					keyColumn.ReadOnly = False
+					Try
+						row(keyColumn) = inserted.Driver_ID
+					Finally
+						keyColumn.ReadOnly = wasReadOnly
+					End Try
 					' With acceptChanges False, every row keeps its state, and calling Update
 					' again on the same table repeats each insert, update and delete.
 					If acceptChanges Then
@@ -845,6 +854,8 @@ Public MustInherit Class tblDriverCollection_Base
 		c.ReadOnly = true
 		c.Unique = true
 		c.AutoIncrement = true
+		c.AutoIncrementSeed = -1
+		c.AutoIncrementStep = -1
 		c = result.Columns.Add(FirstNameColumnName, GetType(String))
 		' MaxLength limits are enforced when a value is set on a row. A FirstName longer than
 		' 15 characters, for example, throws before any SQL runs.

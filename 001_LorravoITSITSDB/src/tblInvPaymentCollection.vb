@@ -195,7 +195,18 @@ Public MustInherit Class tblInvPaymentCollection_Base
             Dim row As DataRow = rows(i)
             Select Case row.RowState
                 Case DataRowState.Added
-                    Insert(MapRow(row))
+                    ' Insert sets InvPayment_ID on the object built by MapRow; it is then copied
+                    ' back into the DataRow, replacing the local key.
+                    Dim inserted As tblInvPaymentRow = MapRow(row)
+                    Insert(inserted)
+                    Dim keyColumn As DataColumn = table.Columns("InvPayment_ID")
+                    Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+                    keyColumn.ReadOnly = False
+                    Try
+                        row(keyColumn) = inserted.InvPayment_ID
+                    Finally
+                        keyColumn.ReadOnly = wasReadOnly
+                    End Try
                     If acceptChanges Then row.AcceptChanges()
                 Case DataRowState.Deleted
                     ' The current values of a deleted row cannot be read. RejectChanges
@@ -462,6 +473,8 @@ Public MustInherit Class tblInvPaymentCollection_Base
         _column.ReadOnly = True
         _column.Unique = True
         _column.AutoIncrement = True
+        _column.AutoIncrementSeed = -1
+        _column.AutoIncrementStep = -1
         _column = _table.Columns.Add("InvoiceNum", GetType(Int32))
         _column.AllowDBNull = False
         _column = _table.Columns.Add("PaymentRN", GetType(Int32))

@@ -519,9 +519,18 @@ Public MustInherit Class tblTicketCollection_Base
 				' Rows in Unchanged or Detached state match no case and are skipped.
 				Case DataRowState.Added
 					' MapRow builds a new object, so the identity value Insert assigns goes to
-					' that object. The Ticket_ID cell of the DataRow keeps whatever it held
-					' before.
-					Me.Insert(MapRow(row))
+					' that object. It is then copied back into the Ticket_ID cell of the DataRow,
+					' replacing the local key.
+					Dim inserted As tblTicketRow = MapRow(row)
+					Me.Insert(inserted)
+					Dim keyColumn As DataColumn = table.Columns(tblTicketCollection_Base.Ticket_IDColumnName)
+					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+					keyColumn.ReadOnly = False
+					Try
+						row(keyColumn) = inserted.Ticket_ID
+					Finally
+						keyColumn.ReadOnly = wasReadOnly
+					End Try
 					' With acceptChanges False, row states are left as they were. A second
 					' call would then send the same inserts, updates and deletes again.
 					If acceptChanges Then
@@ -1302,6 +1311,8 @@ Public MustInherit Class tblTicketCollection_Base
 		column.ReadOnly = True
 		column.Unique = True
 		column.AutoIncrement = True
+		column.AutoIncrementSeed = -1
+		column.AutoIncrementStep = -1
 
 		column = dataTable.Columns.Add(tblTicketCollection_Base.Company_IDColumnName, GetType(Integer))
 		column.AllowDBNull = False
