@@ -291,9 +291,9 @@ Partial Public Class TicketControl
             Me.cbFromIsPit.Checked = Me.cbFrom.MatchFound
             Me.cbToIsPit.Checked = Me.cbTo.MatchFound
             ' Setting the text selects the item without a Leave, so each box's match ID (which the save
-            ' reads) is taken from its selected item here.
+            ' reads) is taken from its selected item here; a box with no match keeps no earlier ID.
             For Each cb As Lorravo.Controls.ComboBox In New Lorravo.Controls.ComboBox() {cbCustomerName, cbFrom, cbTo, cbMaterial, cbDriverName}
-                If cb.MatchFound Then cb.matchID = CType(cb.SelectedItem, Lorravo.Controls.ComplexItem).ID
+                If cb.MatchFound Then cb.matchID = CType(cb.SelectedItem, Lorravo.Controls.ComplexItem).ID Else cb.matchID = 0
             Next
 
             ' The pay mode is derived from the stored rates. A rate of zero or less leaves its box

@@ -79,6 +79,8 @@ Public Class InvoiceTests
         Assert.Equal({0D, 0}, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing).Select(Function(i) i.InvoiceBalance))
         Assert.Equal(55D, r.UnallocatedPayment)
         Assert.Equal(55D, New Customer(db, c).AvailableOverpayment)
+        ' The remainder is kept as an overpayment, as a payment that is not auto-applied is.
+        Assert.Equal(55D, db.tblInvPaymentCollection.GetAsArray("CustomerID=" & c.Company_ID & " AND InvoiceNum=0", Nothing).Single().PaymentAmount)
     End Sub
 
     <Fact>
@@ -137,5 +139,13 @@ Public Class InvoiceTests
         inv.RemoveInvoicePayment(inv.GetPaymentsOnInvoice()(0))
         Dim after = db.tblInvoiceCollection.GetByPrimaryKey(inv.InvoiceNum)
         Assert.Equal({0D, 165D}, {after.Payments, after.InvoiceBalance})
+    End Sub
+
+    ' Right-clicking the invoice list with nothing selected shows no menu instead of failing.
+    <Fact>
+    Public Sub InvoiceMenuWithNothingSelectedIsEmpty()
+        Dim p As New PaymentControl
+        Run(p, "menuInvoice_Popup", p, EventArgs.Empty)
+        Assert.Empty(CType(Ctl(p, "menuInvoice"), ContextMenu).MenuItems)
     End Sub
 End Class

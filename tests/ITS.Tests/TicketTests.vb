@@ -84,6 +84,23 @@ Public Class TicketTests
         Assert.Equal(650D, CDec(c2.tbTotal.Value))
     End Sub
 
+    ' A ticket with no driver, loaded after one with a driver, shows none and keeps none.
+    <Fact>
+    Public Sub TicketWithoutADriverKeepsNoneOfThePreviousTicket()
+        Dim db = TestDb.Open()
+        Dim c = NewTicket(db, "w26none", 9026)
+        Assert.True(c.UpdateDatabase())
+        Dim first = db.tblTicketCollection.GetByPrimaryKey(c.SelectedObject.Ticket_ID)
+        Dim second = db.tblTicketCollection.GetByPrimaryKey(first.Ticket_ID)
+        second.Driver_ID = 0
+        second.Load_TimeTicketNum = 9027
+        db.tblTicketCollection.Insert(second)
+        c.SelectedObject = first
+        c.SelectedObject = second
+        Assert.Equal("", c.cbDriverName.Text)
+        Assert.Equal(0, c.SelectedObject.Driver_ID)
+    End Sub
+
     ' A new ticket whose number the customer already has is refused (the message box is answered OK).
     <Fact>
     Public Sub DuplicateTicketNumberIsRefused()

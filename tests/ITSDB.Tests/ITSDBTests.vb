@@ -77,11 +77,17 @@ Public Class ITSDBTests
         table.Rows(0)("Material") = "Fill sand"
         table.Rows(1).Delete()
         table.Rows.Add(Nothing, "Gravel")
+        table.Rows.Add(Nothing, "Rock")
         materials.Update(table)
         Assert.Equal("Fill sand", materials.GetByPrimaryKey(a.Material_ID).Material)
         Assert.Null(materials.GetByPrimaryKey(b.Material_ID))
         Assert.NotNull(materials.GetRow("[Material]='Gravel'"))
-        Assert.Equal(2, table.Rows.Count)
+        Assert.Equal(3, table.Rows.Count)
+        ' The added rows hold their database keys now, so a second save edits their own records.
+        table.Select("[Material]='Gravel'")(0)("Material") = "Pea gravel"
+        materials.Update(table)
+        Assert.NotNull(materials.GetRow("[Material]='Pea gravel'"))
+        Assert.NotNull(materials.GetRow("[Material]='Rock'"))
     End Sub
 
     <Fact>

@@ -33,6 +33,11 @@ Public Class ServerTests
         Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software\Lorravo\ITS", False)
         ITS_Server.Database.ConnectToServer()
         Assert.Equal("ITS-Demo", ITS_Server.Common.Connection.Database)
+        ' With ITS already attached, a missing demo database is still attached.
+        Call New SqlCommand("DROP DATABASE [ITS-Demo]", ITS_Server.Common.Connection).ExecuteNonQuery()
+        ITS_Server.Common.Connection.Close()
+        ITS_Server.Database.ConnectToServer()
+        Assert.Equal("ITS-Demo", ITS_Server.Common.Connection.Database)
         ITS_Server.Common.Connection.Close()
     End Sub
 
