@@ -143,7 +143,7 @@ INSERT INTO tblGLAccounts (AccountID, AccountDescription, AccountName) VALUES
   (7, 'Customer Overpayments', 'Customer Overpayments'), (8, 'Customer Credits', 'Customer Credits'),
   (9, 'Customer Finance Charges', 'Customer Finance Charges'), (10, 'Sales Returns/Allowances', 'Sales Returns and Allowances');
 GO
--- usp_GetNextInvoiceNum (frmMain.9.vb GetNextInvoiceNum): OUTPUT InvoiceNum = the config counter plus one, stored back.
+-- usp_GetNextInvoiceNum (frmMain.InvoiceRun.vb GetNextInvoiceNum): OUTPUT InvoiceNum = the config counter plus one, stored back.
 CREATE PROCEDURE usp_GetNextInvoiceNum(OUT InvoiceNum int)
 BEGIN
   UPDATE tblConfig SET InvoiceNumber = InvoiceNumber + 1;
@@ -155,7 +155,7 @@ CREATE FUNCTION ITSDate(s varchar(100)) RETURNS datetime
   RETURN CASE WHEN s LIKE '%/%' THEN STR_TO_DATE(s, '%m/%d/%Y') WHEN s LIKE '%,%,%' THEN STR_TO_DATE(s, '%W, %M %e, %Y')
     WHEN s LIKE '%,%' THEN STR_TO_DATE(s, '%W, %e %M %Y') ELSE CAST(s AS datetime) END
 GO
--- Usp_Rpt_ARAging (frmMain.12.vb): one row per invoice dated StartDate..StopDate of the customers named StartCompany..StopCompany,
+-- Usp_Rpt_ARAging (frmMain.ReportsAndConfiguration.vb): one row per invoice dated StartDate..StopDate of the customers named StartCompany..StopCompany,
 -- with what was paid on it by StopDate (tblInvPayment payments, credits and discounts), the balance left and that balance aged at StopDate.
 -- IncludePaidInFull = 0 leaves out invoices with nothing left to pay.
 CREATE PROCEDURE Usp_Rpt_ARAging(StartDate varchar(100), StopDate varchar(100), IncludePaidInFull int, StartCompany varchar(100), StopCompany varchar(100))

@@ -1,5 +1,5 @@
 ' Stand-in for the QuickBooks Foundation Classes 2.1 COM library (QBFC2_1Lib) that the integrated G/L
-' export in frmMain.13.vb drives. QuickBooks is a host program, so this is a plain stand-in with only the
+' export in frmMain.AccountingAndMenus.vb drives. QuickBooks is a host program, so this is a plain stand-in with only the
 ' members that export calls: every journal entry sent with DoRequests is appended as text to
 ' QuickBooks-journal.txt in the temp folder (its path is written to the console), and each answers OK.
 Namespace QBFC2_1Lib
