@@ -1,4 +1,4 @@
-' The Configure screens and the G/L export (issue 9), on the main window as its own Main_Load leaves it:
+' The Configure screens and the G/L export on the main window as its own Main_Load leaves it:
 ' each page is opened through tcConfigure, filled in and saved by its task-panel handler, then read back.
 Public Class ConfigureTests
     Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
@@ -34,32 +34,32 @@ Public Class ConfigureTests
     <Fact>
     Public Sub GeneralSavesLetterheadAndPrefs()
         Dim f = Screen("tpConfigGeneral")
-        C(f, "tbGeneralTitleOfCompany").Text = "w9 Hauling"
+        C(f, "tbGeneralTitleOfCompany").Text = "Config Hauling"
         Dim auto As Boolean = Not C(f, "cbConfigGeneralAutoprint").Checked
         C(f, "cbConfigGeneralAutoprint").Checked = auto
         Click("SaveConfig")
         Dim key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Lorravo\ITS", True)
         Assert.Equal(auto.ToString(), key.GetValue("AutoPrintTicket"))
         Common.prefs.AutoPrintTicket = Not auto : Common.prefs.Save()
-        Assert.Equal("w9 Hauling", Db.tblConfigCollection.GetAll()(0).TitleOfCompany)
+        Assert.Equal("Config Hauling", Db.tblConfigCollection.GetAll()(0).TitleOfCompany)
     End Sub
 
     <Fact>
     Public Sub NewCompanyIsSaved()
         Dim f = Screen("tpConfigCompanies")
         Click("NewCompany")
-        C(C(f, "ccCustomer"), "tbCompaniesName").Text = "w9 Gravel"
+        C(C(f, "ccCustomer"), "tbCompaniesName").Text = "Config Gravel"
         Click("SaveCompany")
         Dim row As tblCustRow = C(f, "ccCustomer").SelectedObject
-        Assert.Equal("w9 Gravel", Db.tblCustCollection.GetByPrimaryKey(row.Company_ID).Company)
+        Assert.Equal("Config Gravel", Db.tblCustCollection.GetByPrimaryKey(row.Company_ID).Company)
     End Sub
 
     <Fact>
     Public Sub NewMaterialIsSaved()
         Dim f = Screen("tpConfigMaterials")
-        C(f, "tbMaterialMaterial").Text = "w9 Topsoil"
+        C(f, "tbMaterialMaterial").Text = "Config Topsoil"
         Click("SaveMaterial")
-        Assert.Contains(Db.tblMaterialCollection.GetAll(), Function(m) m.Material = "w9 Topsoil")
+        Assert.Contains(Db.tblMaterialCollection.GetAll(), Function(m) m.Material = "Config Topsoil")
     End Sub
 
     ' InitPits and InitDrivers keep the Configure tab selected (they used to hand its page to TabControl1).
@@ -68,9 +68,9 @@ Public Class ConfigureTests
         Dim f = Screen("tpConfigPits")
         Assert.Same(C(f, "tpConfigure"), C(f, "TabControl1").SelectedTab)
         Click("NewPit")
-        C(C(f, "ccLocation"), "tbName").Text = "w9 North Pit"
+        C(C(f, "ccLocation"), "tbName").Text = "Config North Pit"
         Click("SavePit")
-        Assert.Contains(Db.tblPitCollection.GetAll(), Function(p) p.PitName = "w9 North Pit")
+        Assert.Contains(Db.tblPitCollection.GetAll(), Function(p) p.PitName = "Config North Pit")
     End Sub
 
     <Fact>
@@ -78,9 +78,9 @@ Public Class ConfigureTests
         Dim f = Screen("tpConfigDrivers")
         Assert.Same(C(f, "tpConfigure"), C(f, "TabControl1").SelectedTab)
         Click("NewDriver")
-        C(C(f, "ccDriver"), "tbLastName").Text = "w9Nine"
+        C(C(f, "ccDriver"), "tbLastName").Text = "ConfigNine"
         Click("SaveDriver")
-        Assert.Contains(Db.tblDriverCollection.GetAll(), Function(d) d.LastName = "w9Nine")
+        Assert.Contains(Db.tblDriverCollection.GetAll(), Function(d) d.LastName = "ConfigNine")
     End Sub
 
     ' The choice, tax labels and G/L account numbers are stored, and the choice takes effect at once.
@@ -88,11 +88,11 @@ Public Class ConfigureTests
     Public Sub AccountingSetupIsSaved()
         Dim f = Screen("tpConfigAccounting")
         C(f, "rbAccountingSoftwareCSV").Checked = True
-        C(f, "tbAccountingTax1Label").Text = "w9 State"
-        CType(C(f, "lvAccounts").Items(0), ListViewItem).SubItems(2).Text = "w9-1000"
+        C(f, "tbAccountingTax1Label").Text = "Config State"
+        CType(C(f, "lvAccounts").Items(0), ListViewItem).SubItems(2).Text = "CFG-1000"
         Click("SaveAccounting")
         Dim cfg = Db.tblConfigCollection.GetAll()(0)
-        Assert.Equal({"3", "w9 State", "w9-1000", "3"}, {cfg.AccountingSoftware.ToString(), cfg.Tax1Label,
+        Assert.Equal({"3", "Config State", "CFG-1000", "3"}, {cfg.AccountingSoftware.ToString(), cfg.Tax1Label,
                      Db.tblGLAccountsCollection.GetByPrimaryKey(1).AccountNum, Common.prefs.AccountingSoftware.ToString()})
         C(f, "rbAccountingSoftwareNone").Checked = True
         Click("SaveAccounting")
@@ -126,7 +126,7 @@ Public Class ConfigureTests
         Assert.Equal({"DATE,ACCNT,AMOUNT", day.ToString("d") & ",Cash,50.0000"}, lines)
     End Sub
 
-    ' Issue 18: an integrated export of two dates sends each date's journal entry to QuickBooks once.
+    ' An integrated export of two dates sends each date's journal entry to QuickBooks once.
     <Fact>
     Public Sub IntegratedExportSendsEachDateOnce()
         Screen("tpConfigAccounting")

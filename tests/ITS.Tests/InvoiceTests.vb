@@ -1,4 +1,4 @@
-' Invoices, payments and credits (issue 11) through frmMain.InvoiceRun, the payment dialogs and cInvoice.
+' Invoices, payments and credits through frmMain.InvoiceRun, the payment dialogs and cInvoice.
 Public Class InvoiceTests
     Private ReadOnly db As Lorravo.ITS.ITSDB.ITSDB = TestDb.Open()
     Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
@@ -15,7 +15,7 @@ Public Class InvoiceTests
     Private Function CustomerWithTickets(name As String) As tblCustRow
         Dim c As New tblCustRow With {.Company = name, .LastInvoiceDate = Today, .AccountOpenedDate = Today}
         db.tblCustCollection.Insert(c)
-        Dim b As New tblBidRow With {.Company_ID = c.Company_ID, .FromLocation = "w11 pit", .ToLocation = "w11 site", .BidDate = Today}
+        Dim b As New tblBidRow With {.Company_ID = c.Company_ID, .FromLocation = "Invoice pit", .ToLocation = "Invoice site", .BidDate = Today}
         db.tblBidCollection.Insert(b)
         For Each t As Decimal() In {New Decimal() {110, 60, 40, 6, 4, -2}, New Decimal() {55, 30, 25, 0, 0, -1}, New Decimal() {70, 40, 30, 0, 0, 5}}
             db.tblTicketCollection.Insert(New tblTicketRow With {.Company_ID = c.Company_ID, .JobNum = b.Bid_ID, .JobDate = Today.AddDays(t(5)),
@@ -51,7 +51,7 @@ Public Class InvoiceTests
 
     <Fact>
     Public Sub InvoiceRunBillsTheTicketsUpToTheDate()
-        Dim c = CustomerWithTickets("w11 run")
+        Dim c = CustomerWithTickets("Invoice run")
         Common.prefs.AccountingSoftware = 1
         Dim gl = db.tblGLJournalEntriesCollection.GetAll().Length
         Assert.Equal(1, InvoiceRun(c))
@@ -69,7 +69,7 @@ Public Class InvoiceTests
 
     <Fact>
     Public Sub CashPaymentIsAppliedAcrossInvoicesAndKeepsTheRest()
-        Dim c = CustomerWithTickets("w11 cash")
+        Dim c = CustomerWithTickets("Invoice cash")
         InvoiceRun(c)
         Dim manual As New frmNewManualInvoice(db, c)
         Ctl(manual, "tbAmount").Value = 80
@@ -85,7 +85,7 @@ Public Class InvoiceTests
 
     <Fact>
     Public Sub OpenCreditIsAppliedToAnInvoice()
-        Dim c = CustomerWithTickets("w11 credit")
+        Dim c = CustomerWithTickets("Invoice credit")
         InvoiceRun(c)
         Dim cust As New Customer(db, c)
         cust.AddCredit(50)
@@ -100,7 +100,7 @@ Public Class InvoiceTests
 
     <Fact>
     Public Sub VoidingAnInvoiceFreesItsTicketsAndPayments()
-        Dim c = CustomerWithTickets("w11 void")
+        Dim c = CustomerWithTickets("Invoice void")
         InvoiceRun(c)
         Dim r = PayCash(c, 100)
         Dim inv As New cInvoice(db, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing)(0))
@@ -112,10 +112,10 @@ Public Class InvoiceTests
         Assert.Empty(db.tblInvPaymentCollection.GetAsArray("PaymentRN=" & r.Receipt_ID, Nothing))
     End Sub
 
-    ' Issue 18: the fuel surcharge (rate x trucking, 0.1 x 65) goes to the customer who is not exempt.
+    ' The fuel surcharge (rate x trucking, 0.1 x 65) goes to the customer who is not exempt.
     <Fact>
     Public Sub InvoiceRunAddsTheSurchargeUnlessExempt()
-        Dim c = CustomerWithTickets("w18 surcharge"), x = CustomerWithTickets("w18 exempt")
+        Dim c = CustomerWithTickets("Invoice surcharge"), x = CustomerWithTickets("Invoice exempt")
         x.SurchargeExempt = True : db.tblCustCollection.Update(x)
         Dim rate As New SqlCommand("UPDATE tblConfig SET FuelSurcharge=@r", Common.Connection)
         rate.Parameters.AddWithValue("@r", 0.1D) : rate.ExecuteNonQuery()
@@ -128,10 +128,10 @@ Public Class InvoiceTests
         Assert.Equal({6.5D, 171.5D, 0D, 165D}, {inv(c).FuelSurcharge, inv(c).TotalAmount, inv(x).FuelSurcharge, inv(x).TotalAmount})
     End Sub
 
-    ' Issue 18: Payments moves with the balance when cash is applied and when that payment is removed.
+    ' Payments moves with the balance when cash is applied and when that payment is removed.
     <Fact>
     Public Sub CashPaymentAndItsRemovalMovePayments()
-        Dim c = CustomerWithTickets("w18 payments")
+        Dim c = CustomerWithTickets("Invoice payments")
         InvoiceRun(c)
         PayCash(c, 100)
         Dim inv As New cInvoice(db, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing)(0))

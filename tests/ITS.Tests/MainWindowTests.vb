@@ -1,4 +1,4 @@
-' The main window's start (issue 8) and the error report (issue 13), through frmMain's own load and Startup's handler.
+' The main window's start and the error report, through frmMain's own load and Startup's handler.
 Public Class MainWindowTests
     Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
@@ -26,14 +26,14 @@ Public Class MainWindowTests
     ' An exception in a screen reaches Startup.OnThreadException: C:\ITS.LOG gets the time, then the exception's text.
     <Fact>
     Public Sub ScreenErrorIsLogged()
-        Dim ex As New InvalidOperationException("w8 screen failed", New ArgumentException("w8 inner"))
+        Dim ex As New InvalidOperationException("screen failed", New ArgumentException("inner failure"))
         Dim t = Closer()
         Startup.OnThreadException(Nothing, New Threading.ThreadExceptionEventArgs(ex))
         t.Dispose()
         Dim lines = IO.File.ReadAllLines("C:\ITS.LOG")
-        Dim i = Array.LastIndexOf(lines, "w8 screen failed")
+        Dim i = Array.LastIndexOf(lines, "screen failed")
         Assert.Equal({"Exception in program:", "----- Message -----"}, {lines(i - 2), lines(i - 1)})
         Assert.InRange(Date.Parse(lines(i - 3).TrimEnd(":"c)), Now.AddMinutes(-1), Now)
-        Assert.Equal("w8 inner", lines(Array.IndexOf(lines, "----- Inner exception ------", i) + 2))
+        Assert.Equal("inner failure", lines(Array.IndexOf(lines, "----- Inner exception ------", i) + 2))
     End Sub
 End Class

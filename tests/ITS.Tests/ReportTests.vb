@@ -1,4 +1,4 @@
-' Reports screen (issue 12): ProcessReports builds the chosen report's data source and hands it to the Crystal
+' Reports screen: ProcessReports builds the chosen report's data source and hands it to the Crystal
 ' stand-in, which prints it to <temp>/<Report>-<time>.txt; each test reads that file back.
 Public Class ReportTests
     Private Const BF = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
@@ -8,10 +8,10 @@ Public Class ReportTests
     ' Two customers, a driver, two tickets on Day (one invoiced) and one the day after, two invoices with a part payment.
     Private Shared Sub MakeData(ByVal db As ITSDB)
         If made Then Return
-        Dim a As New tblCustRow With {.Company = "w12 Alpha", .LastInvoiceDate = Day, .AccountOpenedDate = Day}
-        Dim b As New tblCustRow With {.Company = "w12 Beta", .LastInvoiceDate = Day, .AccountOpenedDate = Day}
+        Dim a As New tblCustRow With {.Company = "Report Alpha", .LastInvoiceDate = Day, .AccountOpenedDate = Day}
+        Dim b As New tblCustRow With {.Company = "Report Beta", .LastInvoiceDate = Day, .AccountOpenedDate = Day}
         db.tblCustCollection.Insert(a) : db.tblCustCollection.Insert(b)
-        Dim dr As New tblDriverRow With {.FirstName = "Dan", .LastName = "w12Driver", .TruckNum = "W12", .BirthDate = Day, .DateofHire = Day, .TerminationDate = Day}
+        Dim dr As New tblDriverRow With {.FirstName = "Dan", .LastName = "ReportDriver", .TruckNum = "R12", .BirthDate = Day, .DateofHire = Day, .TerminationDate = Day}
         db.tblDriverCollection.Insert(dr)
         For Each t In {New tblTicketRow With {.Company_ID = a.Company_ID, .JobDate = Day, .Load_TimeTicketNum = 501, .TruckQty = 2, .Invoiced = True},
                        New tblTicketRow With {.Company_ID = b.Company_ID, .JobDate = Day.AddHours(15), .Load_TimeTicketNum = 502, .TruckQty = 3},
@@ -54,8 +54,8 @@ Public Class ReportTests
         Dim text = Print(f, "DaySheet", "chkDaySheet")
         Assert.Contains("Date: " & Format(Day, "Short Date"), text)
         Assert.Contains("Table DaySheet (2 rows)", text)
-        Assert.Matches("w12 Alpha\t0\t501\t", text)
-        Assert.Matches("w12 Beta\t0\t502\t", text)
+        Assert.Matches("Report Alpha\t0\t501\t", text)
+        Assert.Matches("Report Beta\t0\t502\t", text)
     End Sub
 
     <Fact>
@@ -72,14 +72,14 @@ Public Class ReportTests
     <Fact>
     Public Sub CustomerListIsInNameOrder()
         Dim text = Print(Screen(), "CustomerList", "chkCustomerList")
-        Assert.InRange(text.IndexOf(vbTab & "w12 Alpha" & vbTab), 1, text.IndexOf(vbTab & "w12 Beta" & vbTab) - 1)
+        Assert.InRange(text.IndexOf(vbTab & "Report Alpha" & vbTab), 1, text.IndexOf(vbTab & "Report Beta" & vbTab) - 1)
     End Sub
 
     <Fact>
     Public Sub ARAgingAgesWhatIsLeftToPay()
         Dim f = Screen()
         C(f, "dtpReportARAgingFromDate").Value = Day.AddDays(-60) : C(f, "dtpReportARAgingToDate").Value = Day
-        C(f, "cbARStartCompany").Text = "w12 Alpha" : C(f, "cbARStopCompany").Text = "w12 Beta"
+        C(f, "cbARStartCompany").Text = "Report Alpha" : C(f, "cbARStopCompany").Text = "Report Beta"
         Dim h = C(f, "dtpReportARAgingFromDate").Handle.ToString & C(f, "dtpReportARAgingToDate").Handle.ToString ' Mono's picker has no Text before its window exists
         Dim text = Print(f, "ARAging", "chkReportARAging")
         Assert.Contains("Table ARAging (2 rows)", text)

@@ -1,4 +1,4 @@
-' Issue 10: the quick-ticket control (TicketControl) and the bid-based ticket screen's calculation (frmMain.Ticket_CalcValues).
+' The quick-ticket control (TicketControl) and the bid-based ticket screen's calculation (frmMain.Ticket_CalcValues).
 Public Class TicketTests
     Private Shared Function NewId(sql As String) As Integer
         Call New SqlCommand(sql, Common.Connection).ExecuteNonQuery()
@@ -69,7 +69,7 @@ Public Class TicketTests
     <Fact>
     Public Sub QuickTicketSavesAndReloads()
         Dim db = TestDb.Open()
-        Dim c = NewTicket(db, "w10save", 9001)
+        Dim c = NewTicket(db, "TicketSave", 9001)
         c.cbDriverPayPercentOfTrucking.Checked = True
         c.tbDriverTruckingPercent.Value = 25
         Assert.True(c.UpdateDatabase())
@@ -78,7 +78,7 @@ Public Class TicketTests
         Dim c2 As New TicketControl
         c2.Initialize(db)
         c2.SelectedObject = row
-        Assert.Equal("w10save Co", c2.cbCustomerName.Text)
+        Assert.Equal("TicketSave Co", c2.cbCustomerName.Text)
         Assert.Equal(25.0, CDbl(c2.tbDriverTruckingPercent.Value))
         Assert.Equal(100D, CDec(c2.tbGrossDriverEarnings.Value))
         Assert.Equal(650D, CDec(c2.tbTotal.Value))
@@ -88,7 +88,7 @@ Public Class TicketTests
     <Fact>
     Public Sub TicketWithoutADriverKeepsNoneOfThePreviousTicket()
         Dim db = TestDb.Open()
-        Dim c = NewTicket(db, "w26none", 9026)
+        Dim c = NewTicket(db, "NoDriver", 9026)
         Assert.True(c.UpdateDatabase())
         Dim first = db.tblTicketCollection.GetByPrimaryKey(c.SelectedObject.Ticket_ID)
         Dim second = db.tblTicketCollection.GetByPrimaryKey(first.Ticket_ID)
@@ -105,8 +105,8 @@ Public Class TicketTests
     <Fact>
     Public Sub DuplicateTicketNumberIsRefused()
         Dim db = TestDb.Open()
-        Assert.True(NewTicket(db, "w10dup", 9002).UpdateDatabase())
-        Dim c = Fill(db, "w10dup", 9002)
+        Assert.True(NewTicket(db, "TicketDup", 9002).UpdateDatabase())
+        Dim c = Fill(db, "TicketDup", 9002)
         Dim t = Closer()
         Assert.False(c.IsValid())
         t.Dispose()
@@ -137,7 +137,7 @@ Public Class TicketTests
         Dim host As New Form  ' Mono keeps a list view's selection only once it is on screen
         host.Controls.Add(f.lvTicketsJob)
         host.Show()
-        f.lvTicketsJob.Items.Add("w10 Gravel").Selected = True
+        f.lvTicketsJob.Items.Add("Job Gravel").Selected = True
         f.tbTicketGrossWeight.Text = "30"
         f.tbTicketTareWeight.Text = "10"
         f.tbTicketTruckQty.Text = "3"
@@ -154,7 +154,7 @@ Public Class TicketTests
         host.Close()
     End Sub
 
-    ' Issue 17: the Tickets and Bids screens on the main window.
+    ' The Tickets and Bids screens on the main window.
     Private Const NP = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
 
     ' Runs a private handler of the main window as its link or key would, closing the message boxes it shows.
@@ -198,7 +198,7 @@ Public Class TicketTests
     <Fact>
     Public Sub BidTicketSaveStoresPayrollOfItsOwnDriverGross()
         Dim db = TestDb.Open(), f As frmMain = Nothing
-        Dim t = LoadedTicket(db, "w17 pay", f)
+        Dim t = LoadedTicket(db, "Ticket pay", f)
         f.tbTicketTruckQty.Text = "4"
         Assert.Equal(100D, CDec(f.tbTicketDriverGross.Value))
         Run(f, "SaveTicket", Nothing, EventArgs.Empty)
@@ -211,7 +211,7 @@ Public Class TicketTests
     <Fact>
     Public Sub CopiedTicketKeepsTheCustomer()
         Dim db = TestDb.Open(), f As frmMain = Nothing
-        Dim t = LoadedTicket(db, "w17 copy", f)
+        Dim t = LoadedTicket(db, "Ticket copy", f)
         Run(f, "CopyTicket")
         Dim copy As Tickets.tblTicketRow = GetType(frmMain).GetField("currentTicket", NP).GetValue(f)
         Assert.Equal(t.Company_ID, copy.Company_ID)
@@ -223,13 +223,13 @@ Public Class TicketTests
     <Fact>
     Public Sub QuickTicketSearchIncludesTheToDay()
         Dim db = TestDb.Open()
-        Dim c As New tblCustRow With {.Company = "w17 today Co", .TaxNumber = "", .LastInvoiceDate = Today, .AccountOpenedDate = Today}
+        Dim c As New tblCustRow With {.Company = "Ticket today Co", .TaxNumber = "", .LastInvoiceDate = Today, .AccountOpenedDate = Today}
         db.tblCustCollection.Insert(c)
         For n = 1 To 2
             db.tblTicketCollection.Insert(New tblTicketRow With {.Company_ID = c.Company_ID, .Load_TimeTicketNum = 1710 + n, .JobDate = Today.AddHours(23)})
         Next
         Dim f = TestDb.ShowMain()
-        f.taskMain.Controls.Find("tbTaskSearchName", True)(0).Text = "w17 today"
+        f.taskMain.Controls.Find("tbTaskSearchName", True)(0).Text = "Ticket today"
         Run(f, "SearchForQuickTickets", Nothing, EventArgs.Empty)
         Dim results As ListView = GetType(frmMain).GetField("lvQuickTicketResults", NP).GetValue(f)
         Assert.Equal(2, results.Items.Count)
@@ -240,7 +240,7 @@ Public Class TicketTests
     <Fact>
     Public Sub ReloadedBidKeepsItsDriverRate()
         Dim db = TestDb.Open(), f As frmMain = Nothing
-        Dim t = LoadedTicket(db, "w17 bid", f)
+        Dim t = LoadedTicket(db, "Ticket bid", f)
         Run(f, "InitBids")
         Run(f, "LoadBid", t.JobNum)
         Assert.True(Run(f, "SaveBid"))
@@ -248,11 +248,11 @@ Public Class TicketTests
         f.Close()
     End Sub
 
-    ' Issue 23: a bid loaded after "Create a new bid" finds its company again, though the box showed that company before.
+    ' A bid loaded after "Create a new bid" finds its company again, though the box showed that company before.
     <Fact>
     Public Sub BidLoadedAfterNewBidKeepsItsCompany()
         Dim db = TestDb.Open(), f As frmMain = Nothing
-        Dim t = LoadedTicket(db, "w23 new", f)
+        Dim t = LoadedTicket(db, "Ticket new bid", f)
         Run(f, "InitBids")
         Run(f, "LoadBid", t.JobNum)
         Run(f, "NewBid", Nothing, EventArgs.Empty)

@@ -15,7 +15,7 @@ Public Class ToolsTests
         Dim form As New frmBackup
         Run(form, "btnBackupNow_LinkClicked", Nothing, Nothing)
         Dim config = db.tblConfigCollection.GetAll()(0)
-        config.TitleOfCompany = "w13 changed"
+        config.TitleOfCompany = "Tools changed"
         db.tblConfigCollection.Update(config)
         Run(form, "ExecuteScript", "USE master;" & vbLf & "GO" & vbLf & "RESTORE DATABASE [" & name & "] FROM DISK = 'C:\Program Files\Lorravo\Intelligent Trucking Solution\BACKUP\" & name & ".BAK' With RECOVERY;" & vbLf & "GO")
         Database.SetActiveDatabase(name)
