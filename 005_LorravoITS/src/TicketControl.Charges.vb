@@ -339,7 +339,7 @@ Partial Public Class TicketControl
         RefreshCharges()
     End Sub
 
-    Private Sub dbDriverPayCommision_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDriverPayPercentOfTrucking.CheckedChanged
+    Private Sub cbDriverPayPercentOfTrucking_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDriverPayPercentOfTrucking.CheckedChanged
         If cbDriverPayPercentOfTrucking.Checked Then
             ' Clearing hourly pay runs its handler, which disables the hourly rate box.
             cbDriverPayHourly.Checked = False

@@ -150,7 +150,7 @@ Partial Public Class frmMain
             'get our dates
             Dim startDate As Date = CDate(Me.taskMain.GetControlValue("dtpTaskSearchStart"))
             Dim endDate As Date = CDate(Me.taskMain.GetControlValue("dtpTaskSearchEnd"))
-            Dim weekNum As Integer
+            Dim count As Integer
 
             'load the invoices from those dates
             Dim da As New SqlClient.SqlDataAdapter( _
@@ -176,7 +176,7 @@ Partial Public Class frmMain
             sub1 = Me.taskMain.AddPanel("Search Results", True)
             Dim lv As ListView = sub1.AddListView("lvTaskSearchResults", tbl)
             AddHandler lv.SelectedIndexChanged, AddressOf Me.lvInvoiceTaskSearchResults_SelectedIndexChanged
-            weekNum = 0
+            count = 0
             With lv
                 ' Clear drops both the items and the columns built from tbl, so the columns are
                 ' redefined and the rows are added by hand.
@@ -187,7 +187,7 @@ Partial Public Class frmMain
             For Each inv As DataRow In tbl.Rows
                 ' The count is checked before the row is added. The loop stops once 100 rows
                 ' have been added and more remain, and the user is told the results were cut.
-                If weekNum >= 100 Then
+                If count >= 100 Then
                     MsgBox("Only the first 100 search results were returned.", MsgBoxStyle.Information)
                     Exit For
                 End If
@@ -197,7 +197,7 @@ Partial Public Class frmMain
                 ' The invoice number is kept in Tag so the selection handler can load the invoice.
                 lvi.Tag = inv("InvoiceNum")
                 lvi.SubItems.Add(CType(inv("InvoiceDate"), String))
-                weekNum += 1
+                count += 1
             Next
             lv.Sort()
             lv.Refresh()
