@@ -42,11 +42,11 @@ Public Class OldComboBox
     End Sub
 
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
-
+        MyBase.OnTextChanged(e)
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
-
+        MyBase.OnLostFocus(e)
     End Sub
 
     ''' <summary>
