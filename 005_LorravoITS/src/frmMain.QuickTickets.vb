@@ -301,6 +301,10 @@ Partial Public Class frmMain
     Private Sub PrintQuickTicket(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Dim ticket As Lorravo.ITS.ITSDB.tblTicketRow = ccTicket.SelectedObject
+            If ticket Is Nothing Then
+                MsgBox("There is no currently selected ticket to print.")
+                Exit Sub
+            End If
             Dim report As New Report(cnTrucking)
             report.ProcessTicketReport(ticket.Ticket_ID, True)
         Catch ex As Exception

@@ -15,10 +15,11 @@ Public Class MainWindowTests
         Assert.False(Ctl(f, "tbMain").Buttons(0).Visible)
         Assert.Equal("DEMO", frmMain.license.SerialNumber)
         Assert.Equal(1, Ctl(f, "dsConfig").tblConfig.Rows.Count)
-        ' Save with no ticket on screen, as after a delete, says so instead of failing.
+        ' Save and print with no ticket on screen, as after a delete, say so instead of failing.
         Ctl(f, "ccTicket").SelectedObject = Nothing
         Dim t = Closer()
         GetType(frmMain).GetMethod("SaveQuickTicket", NP).Invoke(f, {Nothing, EventArgs.Empty})
+        GetType(frmMain).GetMethod("PrintQuickTicket", NP).Invoke(f, {Nothing, EventArgs.Empty})
         t.Dispose()
         f.Hide()
     End Sub
