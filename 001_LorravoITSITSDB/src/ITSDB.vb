@@ -47,6 +47,18 @@ Public Class ITSDB
         Return p
     End Function
 
+    ' Puts the key the database gave an inserted row into its DataRow, past the key column's ReadOnly.
+    Friend Shared Sub SetInsertedKey(ByVal row As DataRow, ByVal keyColumnName As String, ByVal key As Integer)
+        Dim keyColumn As DataColumn = row.Table.Columns(keyColumnName)
+        Dim wasReadOnly As Boolean = keyColumn.ReadOnly
+        keyColumn.ReadOnly = False
+        Try
+            row(keyColumn) = key
+        Finally
+            keyColumn.ReadOnly = wasReadOnly
+        End Try
+    End Sub
+
     Public Sub BeginTransaction()
         If _depth = 0 Then _transaction = _connection.BeginTransaction()
         _depth += 1

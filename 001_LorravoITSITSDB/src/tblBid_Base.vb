@@ -642,14 +642,7 @@ Public MustInherit Class tblBidCollection_Base
 					' again.
 					Dim inserted As tblBidRow = Me.MapRow(row)
 					Me.Insert(inserted)
-					Dim keyColumn As DataColumn = table.Columns(Bid_IDColumnName)
-					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
-					keyColumn.ReadOnly = False
-					Try
-						row(keyColumn) = inserted.Bid_ID
-					Finally
-						keyColumn.ReadOnly = wasReadOnly
-					End Try
+					ITSDB.SetInsertedKey(row, Bid_IDColumnName, inserted.Bid_ID)
 					If acceptChanges Then row.AcceptChanges()
 				Case DataRowState.Deleted
 					' A deleted row's current values cannot be read, so the delete is undone

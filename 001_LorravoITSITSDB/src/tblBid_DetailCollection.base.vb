@@ -219,14 +219,7 @@ Public MustInherit Class tblBid_DetailCollection_Base
                     ' copied back into this DataRow, replacing the key the DataTable gave it.
                     Dim inserted As tblBid_DetailRow = Me.MapRow(row)
                     Me.Insert(inserted)
-                    Dim keyColumn As DataColumn = table.Columns(Me.Bid_Detail_IDColumnName)
-                    Dim wasReadOnly As Boolean = keyColumn.ReadOnly
-                    keyColumn.ReadOnly = False
-                    Try
-                        row(keyColumn) = inserted.Bid_Detail_ID
-                    Finally
-                        keyColumn.ReadOnly = wasReadOnly
-                    End Try
+                    ITSDB.SetInsertedKey(row, Me.Bid_Detail_IDColumnName, inserted.Bid_Detail_ID)
                     If acceptChanges Then row.AcceptChanges
                 Case DataRowState.Deleted
                     ' A deleted row's values cannot be read, so its changes are rolled back just

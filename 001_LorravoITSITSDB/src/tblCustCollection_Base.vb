@@ -406,14 +406,7 @@ Public MustInherit Class tblCustCollection_Base
                     ' and that value is then copied back into the DataRow's key column.
                     Dim insertedRow As tblCustRow = MapRow(row)
                     Me.Insert(insertedRow)
-                    Dim keyColumn As DataColumn = table.Columns(Company_IDColumnName)
-                    Dim keyWasReadOnly As Boolean = keyColumn.ReadOnly
-                    keyColumn.ReadOnly = False
-                    Try
-                        row(keyColumn) = insertedRow.Company_ID
-                    Finally
-                        keyColumn.ReadOnly = keyWasReadOnly
-                    End Try
+                    ITSDB.SetInsertedKey(row, Company_IDColumnName, insertedRow.Company_ID)
                     If acceptChanges Then
                         row.AcceptChanges()
                     End If

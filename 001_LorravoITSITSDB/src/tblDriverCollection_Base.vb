@@ -397,14 +397,7 @@ Public MustInherit Class tblDriverCollection_Base
 					' then copied back into the DataRow, replacing its local AutoIncrement value.
 					Dim inserted As tblDriverRow = Me.MapRow(row)
 					Me.Insert(inserted)
-					Dim keyColumn As DataColumn = table.Columns(Driver_IDColumnName)
-					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
-					keyColumn.ReadOnly = False
-					Try
-						row(keyColumn) = inserted.Driver_ID
-					Finally
-						keyColumn.ReadOnly = wasReadOnly
-					End Try
+					ITSDB.SetInsertedKey(row, Driver_IDColumnName, inserted.Driver_ID)
 					' With acceptChanges False, every row keeps its state, and calling Update
 					' again on the same table repeats each insert, update and delete.
 					If acceptChanges Then

@@ -177,14 +177,7 @@ Public MustInherit Class tblGLJournalEntriesCollection_Base
 					' DataRow, replacing the local key from its AutoIncrement column.
 					Dim inserted As tblGLJournalEntriesRow = MapRow(row)
 					Insert(inserted)
-					Dim keyColumn As DataColumn = table.Columns(TransactionIDColumnName)
-					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
-					keyColumn.ReadOnly = False
-					Try
-						row(keyColumn) = inserted.TransactionID
-					Finally
-						keyColumn.ReadOnly = wasReadOnly
-					End Try
+					ITSDB.SetInsertedKey(row, TransactionIDColumnName, inserted.TransactionID)
 					If acceptChanges Then row.AcceptChanges()
 				' A deleted row's current values cannot be read. RejectChanges restores them
 				' so the key is available, and Delete re-marks the row even if the database

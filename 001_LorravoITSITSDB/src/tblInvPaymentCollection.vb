@@ -199,14 +199,7 @@ Public MustInherit Class tblInvPaymentCollection_Base
                     ' back into the DataRow, replacing the local key.
                     Dim inserted As tblInvPaymentRow = MapRow(row)
                     Insert(inserted)
-                    Dim keyColumn As DataColumn = table.Columns("InvPayment_ID")
-                    Dim wasReadOnly As Boolean = keyColumn.ReadOnly
-                    keyColumn.ReadOnly = False
-                    Try
-                        row(keyColumn) = inserted.InvPayment_ID
-                    Finally
-                        keyColumn.ReadOnly = wasReadOnly
-                    End Try
+                    ITSDB.SetInsertedKey(row, "InvPayment_ID", inserted.InvPayment_ID)
                     If acceptChanges Then row.AcceptChanges()
                 Case DataRowState.Deleted
                     ' The current values of a deleted row cannot be read. RejectChanges

@@ -279,14 +279,7 @@ Public MustInherit Class tblMaterialCollection_Base
            Dim newValue As tblMaterialRow = MapRow(row)
            Insert(newValue)
            ' Copy the database key back into the row so later edits and deletes find the record.
-           Dim idColumn As DataColumn = table.Columns(Material_IDColumnName)
-           Dim wasReadOnly As Boolean = idColumn.ReadOnly
-           idColumn.ReadOnly = False
-           Try
-             row(idColumn) = newValue.Material_ID
-           Finally
-             idColumn.ReadOnly = wasReadOnly
-           End Try
+           ITSDB.SetInsertedKey(row, Material_IDColumnName, newValue.Material_ID)
            If acceptChanges Then 
              row.AcceptChanges()
            End If

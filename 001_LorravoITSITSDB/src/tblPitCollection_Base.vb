@@ -242,14 +242,7 @@ Public MustInherit Class tblPitCollection_Base
                ' onto that object and is then copied back onto the DataRow.
                Dim inserted As tblPitRow = MapRow(row)
                Insert(inserted)
-               Dim keyColumn As DataColumn = table.Columns(Pit_IDColumnName)
-               Dim wasReadOnly As Boolean = keyColumn.ReadOnly
-               keyColumn.ReadOnly = False
-               Try
-                  row(keyColumn) = inserted.Pit_ID
-               Finally
-                  keyColumn.ReadOnly = wasReadOnly
-               End Try
+               ITSDB.SetInsertedKey(row, Pit_IDColumnName, inserted.Pit_ID)
                If acceptChanges Then row.AcceptChanges()
 
             Case DataRowState.Deleted

@@ -247,14 +247,7 @@ Public MustInherit Class tblReceiptCollection_Base
                     ' it is then copied back into the DataRow so later saves use it.
                     Dim inserted As tblReceiptRow = MapRow(row)
                     Insert(inserted)
-                    Dim idColumn As DataColumn = table.Columns(Receipt_IDColumnName)
-                    Dim idWasReadOnly As Boolean = idColumn.ReadOnly
-                    idColumn.ReadOnly = False
-                    Try
-                        row(idColumn) = inserted.Receipt_ID
-                    Finally
-                        idColumn.ReadOnly = idWasReadOnly
-                    End Try
+                    ITSDB.SetInsertedKey(row, Receipt_IDColumnName, inserted.Receipt_ID)
                     If acceptChanges Then
                         row.AcceptChanges()
                     End If

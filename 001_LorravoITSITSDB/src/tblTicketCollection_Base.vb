@@ -523,14 +523,7 @@ Public MustInherit Class tblTicketCollection_Base
 					' replacing the local key.
 					Dim inserted As tblTicketRow = MapRow(row)
 					Me.Insert(inserted)
-					Dim keyColumn As DataColumn = table.Columns(tblTicketCollection_Base.Ticket_IDColumnName)
-					Dim wasReadOnly As Boolean = keyColumn.ReadOnly
-					keyColumn.ReadOnly = False
-					Try
-						row(keyColumn) = inserted.Ticket_ID
-					Finally
-						keyColumn.ReadOnly = wasReadOnly
-					End Try
+					ITSDB.SetInsertedKey(row, tblTicketCollection_Base.Ticket_IDColumnName, inserted.Ticket_ID)
 					' With acceptChanges False, row states are left as they were. A second
 					' call would then send the same inserts, updates and deletes again.
 					If acceptChanges Then
