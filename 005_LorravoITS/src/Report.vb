@@ -122,9 +122,6 @@ Public Class Report
             ' query didn't return data.  The user could be told
             ' something like "No driver was found", but they will
             ' not know which driver.
-            If ds.tblTicket.Rows.Count() = 0 Then
-                MsgBox("No ticket was found.  Contact Lorravo Technical support", MsgBoxStyle.Exclamation)
-            End If
             If ds.tblDriver.Rows.Count() = 0 Then
                 MsgBox("No driver was found.  Contact Lorravo Technical support", MsgBoxStyle.Exclamation)
             End If
