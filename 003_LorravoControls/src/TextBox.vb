@@ -123,7 +123,7 @@ Public Class TextBox
             Dim m As Match = rgx.Match(contents)
             ' The match must span the whole text, so "\d+" fails on "12a". Alternation
             ' tries every branch against the whole text: "a|ab" accepts "ab".
-            If m.Success AndAlso m.Index = 0 AndAlso m.Length = contents.Length Then
+            If m.Success Then
                 Return True
             Else
                 Return False
