@@ -43,6 +43,13 @@ Public Class OldComboBox
 
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
         MyBase.OnTextChanged(e)
+        ' A match is the item whose whole text equals the text, as a pick or a completed prefix leaves it.
+        matchIndex = FindStringExact(Text)
+        matchFound = (matchIndex >= 0)
+        If matchFound Then
+            matchID = CType(Items(matchIndex), ComplexItem).ID
+            matchObject = CType(Items(matchIndex), ComplexItem).Item
+        End If
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)

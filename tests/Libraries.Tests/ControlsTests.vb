@@ -38,14 +38,23 @@ Public Class ControlsTests
         Public Sub Type(c As Char)
             OnKeyPress(New System.Windows.Forms.KeyPressEventArgs(c))
         End Sub
+        Public Sub LeaveBox()
+            OnLeave(EventArgs.Empty)
+        End Sub
     End Class
 
     <Fact>
     Public Sub OldComboBoxCompletesPrefix()
         Dim cb As New TypingOldComboBox With {.AutoComplete = True}
         cb.Items.Add(New ComplexItem("Gravel", 3, Nothing))
+        Dim found As Integer = -1
+        AddHandler cb.MatchWasFound, Sub(id As Integer, ByRef item As Object) found = id
         cb.Type("g"c)
         Assert.Equal("Gravel", cb.Text)
+        ' Leaving the box with the completed item keeps it and reports the match.
+        cb.LeaveBox()
+        Assert.Equal("Gravel", cb.Text)
+        Assert.Equal(3, found)
     End Sub
 
     <Fact>
