@@ -107,9 +107,6 @@ Public Class CustomerControl
             item.Company = tbCompaniesName.Text
             item.Fax = tbFax.Text
             item.NonTaxableCode = tbNonTaxable.Text
-            ' Every write-back also resets OpeningBalance to 0, even if no edited field maps to
-            ' it.
-            item.OpeningBalance = 0
             item.Phone = tbPhone.Text
             item.ReasonForCode = tbReason.Text
             item.State = tbState.Text

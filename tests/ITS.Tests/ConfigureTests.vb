@@ -52,6 +52,12 @@ Public Class ConfigureTests
         Click("SaveCompany")
         Dim row As tblCustRow = C(f, "ccCustomer").SelectedObject
         Assert.Equal("Config Gravel", Db.tblCustCollection.GetByPrimaryKey(row.Company_ID).Company)
+        ' An edit keeps the opening balance, which no box shows.
+        row.OpeningBalance = 40 : Db.tblCustCollection.Update(row)
+        Click("LoadCompany", row.Company_ID)
+        C(C(f, "ccCustomer"), "tbCity").Text = "Config City"
+        Click("SaveCompany")
+        Assert.Equal(40D, Db.tblCustCollection.GetByPrimaryKey(row.Company_ID).OpeningBalance)
     End Sub
 
     <Fact>
