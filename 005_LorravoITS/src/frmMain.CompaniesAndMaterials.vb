@@ -227,11 +227,11 @@ Partial Public Class frmMain
                 dsCompanies.tblCust.Clear()
                 daCompanies.Fill(dsCompanies.tblCust)
                 ccCustomer.HasChanges = False
+                MsgBox("The company was saved successfully.", MsgBoxStyle.Information)
+                Me.hasChanges = False
             End If
 
             Common.StopBusy()
-            MsgBox("The company was saved successfully.", MsgBoxStyle.Information)
-            Me.hasChanges = False
         Catch ex As Exception
             MsgBox("There was an error while saving the company.", MsgBoxStyle.Exclamation)
         End Try

@@ -93,6 +93,7 @@ Partial Public Class frmMain
             StartBusy()
 
             If Not ccLocation.IsValid Then
+                StopBusy()
                 Exit Sub
             End If
 
@@ -338,13 +339,13 @@ Partial Public Class frmMain
             If Me.ccDriver.IsValid Then
                 db.tblDriverCollection.Update(Me.ccDriver.SelectedObject)
                 Me.ccDriver.HasChanges = False
+
+                hasChanges = False
+
+                MsgBox("The record was saved successfully.", MsgBoxStyle.Information)
             End If
 
             StopBusy()
-
-            hasChanges = False
-
-            MsgBox("The record was saved successfully.", MsgBoxStyle.Information)
         Catch ex As Exception
             MsgBox("There was an error while saving the driver.", MsgBoxStyle.Exclamation)
         End Try
