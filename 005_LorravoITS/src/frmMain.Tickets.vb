@@ -97,7 +97,7 @@ Partial Public Class frmMain
                 If Msg = MsgBoxResult.Cancel Then Return
 
                 If Msg = MsgBoxResult.Yes Then
-                    If SaveBid() = False Then Return
+                    SaveTicket(Nothing, Nothing)
                 End If
             End If
 
@@ -151,7 +151,7 @@ Partial Public Class frmMain
                 If Msg = MsgBoxResult.Cancel Then Return
 
                 If Msg = MsgBoxResult.Yes Then
-                    If SaveBid() = False Then Return
+                    SaveTicket(Nothing, Nothing)
                 End If
             End If
 
