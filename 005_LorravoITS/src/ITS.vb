@@ -564,8 +564,7 @@ Public Class DMO
 
         Try
             srv.LoginSecure = True
-            srv.Start(True, "Data Server=10.0.0.229,1433", "sa", "<password>")
-            srv.Start(True, "10.0.0.229,1433", "sa", "<password>")
+            srv.Start(True, serverName, "sa", "<password>")
             MsgBox("started")
             srv.Registry.AutostartServer = True
         Catch ex As Exception
