@@ -223,7 +223,7 @@ Public Class cInvoice
                 .CheckNum = CheckNum
                 .CustomerID = Me.Company_ID
                 .DiscountTaken = 0
-                .InvoiceNum = 0
+                .InvoiceNum = Me.InvoiceNum
                 .IsCredit = False
                 .PaymentAmount = amount
                 .PaymentDate = Now()

@@ -57,7 +57,7 @@ Partial Public Class frmMain
                         " tblCust.Company,tblCust.SurchargeExempt,tblBid.Bid_ID,tblBid.FromLocation,tblBid.ToLocation FROM tblTicket" & vbNewLine & _
                         " LEFT JOIN tblCust ON tblTicket.Company_ID=tblCust.Company_ID" & vbNewLine & _
                         " LEFT JOIN tblBid ON tblTicket.JobNum=tblBid.Bid_ID" & vbNewLine & _
-                        " WHERE JobDate <= '" & Format(dtEndDate.AddDays(1), "Short Date") & "' AND Invoiced=0 AND ISNULL(InvoiceNum,'')=''" & vbNewLine
+                        " WHERE JobDate < '" & Format(dtEndDate.AddDays(1), "Short Date") & "' AND Invoiced=0 AND ISNULL(InvoiceNum,'')=''" & vbNewLine
             If CustomerID > 0 Then
                 sqlQuery &= " AND tblTicket.Company_ID=" & CustomerID
             End If
@@ -161,11 +161,11 @@ Partial Public Class frmMain
                     ' write at a group change runs before this point, so it still sees the
                     ' previous group's values.
                     TicketID = .Rows(i).Item("Ticket_ID")
-                    BidID = .Rows(i).Item("Bid_ID")
+                    BidID = Val(.Rows(i).Item("Bid_ID") & "")
                     PitID = .Rows(i).Item("Pit_ID")
                     CustID = .Rows(i).Item("Company_ID")
-                    ToLoc = .Rows(i).Item("ToLocation")
-                    LoadOrigin = .Rows(i).Item("FromLocation")
+                    ToLoc = .Rows(i).Item("ToLocation") & ""
+                    LoadOrigin = .Rows(i).Item("FromLocation") & ""
 
                     ' this sets the ticket to invoiced
                     sqlQuery = "UPDATE tblTicket SET Invoiced=1,InvoiceNum=" & INVOICENUM & " WHERE Ticket_ID=" & TicketID

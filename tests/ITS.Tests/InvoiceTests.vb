@@ -11,13 +11,13 @@ Public Class InvoiceTests
         Return o.GetType().GetProperty(name, NP).GetValue(o, Nothing)
     End Function
 
-    ' A customer with a bid and two un-invoiced tickets (110 and 55) before today, one more after it.
+    ' A customer with a bid and two un-invoiced tickets (110 and 55) before today, one more the day after.
     Private Function CustomerWithTickets(name As String) As tblCustRow
         Dim c As New tblCustRow With {.Company = name, .LastInvoiceDate = Today, .AccountOpenedDate = Today}
         db.tblCustCollection.Insert(c)
         Dim b As New tblBidRow With {.Company_ID = c.Company_ID, .FromLocation = "Invoice pit", .ToLocation = "Invoice site", .BidDate = Today}
         db.tblBidCollection.Insert(b)
-        For Each t As Decimal() In {New Decimal() {110, 60, 40, 6, 4, -2}, New Decimal() {55, 30, 25, 0, 0, -1}, New Decimal() {70, 40, 30, 0, 0, 5}}
+        For Each t As Decimal() In {New Decimal() {110, 60, 40, 6, 4, -2}, New Decimal() {55, 30, 25, 0, 0, -1}, New Decimal() {70, 40, 30, 0, 0, 1}}
             db.tblTicketCollection.Insert(New tblTicketRow With {.Company_ID = c.Company_ID, .JobNum = b.Bid_ID, .JobDate = Today.AddDays(t(5)),
                 .Total = t(0), .MaterialTotal = t(1), .TruckingTotal = t(2), .Tax = t(3), .Tax2 = t(4),
                 .MaterialQty = 10, .MaterialRateUnit = "Tons", .TruckQty = 1, .TruckRateUnit = "Loads"})
@@ -65,6 +65,10 @@ Public Class InvoiceTests
         Dim entries = db.tblGLJournalEntriesCollection.GetAll().Skip(gl)
         Assert.Equal({165D, -65, -90, -6, -4}, entries.Select(Function(j) j.Amount))
         Assert.Equal(0, InvoiceRun(c))
+        ' A ticket whose bid is gone is billed with no bid and no locations.
+        db.tblTicketCollection.Insert(New tblTicketRow With {.Company_ID = c.Company_ID, .JobNum = 0, .JobDate = Today, .Total = 10,
+            .MaterialRateUnit = "Tons", .TruckRateUnit = "Loads"})
+        Assert.Equal(1, InvoiceRun(c))
     End Sub
 
     <Fact>
@@ -139,6 +143,9 @@ Public Class InvoiceTests
         inv.RemoveInvoicePayment(inv.GetPaymentsOnInvoice()(0))
         Dim after = db.tblInvoiceCollection.GetByPrimaryKey(inv.InvoiceNum)
         Assert.Equal({0D, 165D}, {after.Payments, after.InvoiceBalance})
+        ' A payment added to the invoice is listed on it.
+        inv.AddPayment(15, 7)
+        Assert.Equal(15D, inv.GetPaymentsOnInvoice().Single().PaymentAmount)
     End Sub
 
     ' Right-clicking the invoice list with nothing selected shows no menu instead of failing.
