@@ -430,10 +430,8 @@ Partial Public Class frmMain
                     ",@StartCompany=@StartCompany" & _
                     ",@StopCompany=@StopCompany;"
                 da = New SqlClient.SqlDataAdapter(strSQL, cnTrucking)
-                ' The dates are sent as the pickers' displayed text, so the server has to read
-                ' the text in that display format.
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Text))
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Text))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Value))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Value))
                 ' Prefixing "" turns a Nothing result into an empty string before it is bound.
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartCompany", "" & cbARStartCompany.TranslatedTextForSearchStart(True)))
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopCompany", "" & cbARStopCompany.TranslatedTextForSearchStart(False)))
@@ -474,8 +472,8 @@ Partial Public Class frmMain
                     ",@StartCompany=@StartCompany" & _
                     ",@StopCompany=@StopCompany;"
                 da = New SqlClient.SqlDataAdapter(strSQL, cnTrucking)
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Text))
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Text))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Value))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Value))
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartCompany", "" & cbARStartCompany.TranslatedTextForSearchStart(True)))
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopCompany", "" & cbARStopCompany.TranslatedTextForSearchStart(False)))
 

@@ -86,5 +86,13 @@ Public Class ReportTests
         ' Invoice 91201: 100 less 30 paid, 40 days old (31 to 60); 91202: 250, current.
         Assert.Matches("\t91201\t[^\n]*\t100.0000\t30.0000\t70.0000\t40\t0.0000\t70.0000\t0.0000\t0.0000", text)
         Assert.Matches("\t91202\t[^\n]*\t250.0000\t0.0000\t250.0000\t0\t250.0000\t0.0000\t0.0000\t0.0000", text)
+        ' The pickers' dates reach the server whatever the regional date format.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Contains("Table ARAging (2 rows)", Print(f, "ARAging", "chkReportARAging"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 End Class
