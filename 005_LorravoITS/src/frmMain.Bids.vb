@@ -42,11 +42,11 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' End stops the process at once, so frmMain_Closing does not run: no journal export prompt, no
-    ''' prefs.Save and no connection close.
+    ''' Closing the window runs frmMain_Closing: the journal export prompt, prefs.Save and the
+    ''' connection close.
     ''' </summary>
     Private Sub miFile_Exit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miFile_Exit.Click
-        End
+        Me.Close()
     End Sub
 
     Private Sub miHelp_About_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miHelp_About.Click

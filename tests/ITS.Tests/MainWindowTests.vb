@@ -21,7 +21,9 @@ Public Class MainWindowTests
         GetType(frmMain).GetMethod("SaveQuickTicket", NP).Invoke(f, {Nothing, EventArgs.Empty})
         GetType(frmMain).GetMethod("PrintQuickTicket", NP).Invoke(f, {Nothing, EventArgs.Empty})
         t.Dispose()
-        f.Hide()
+        ' File > Exit closes the window through its Closing handler, which closes the connection.
+        GetType(frmMain).GetMethod("miFile_Exit_Click", NP).Invoke(f, {Nothing, EventArgs.Empty})
+        Assert.Equal(ConnectionState.Closed, Common.Connection.State)
     End Sub
 
     ' An exception in a screen reaches Startup.OnThreadException: C:\ITS.LOG gets the time, then the exception's text.
