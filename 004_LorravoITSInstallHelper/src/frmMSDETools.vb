@@ -267,8 +267,9 @@ Partial Public Class frmMSDETools
             comm = New SqlCommand(statement, conn)
             comm.ExecuteNonQuery()
 
-            ' Startup procedures run only while this option is 1.
-            statement = "exec sp_configure 'scan for startup procs', 1"
+            ' Startup procedures run only while this option is 1. It is an advanced option, so
+            ' advanced options are shown first.
+            statement = "exec sp_configure 'show advanced options', 1; RECONFIGURE; exec sp_configure 'scan for startup procs', 1"
             comm = New SqlCommand(statement, conn)
             comm.ExecuteNonQuery()
 

@@ -31,6 +31,8 @@ Partial Public Class Session
     Sub Exec(st As String, pars As Dictionary(Of String, Object))
         ' The install helper's SQL Server Agent start-up procedure: the agent is a host service here.
         If Regex.IsMatch(st, "AutoStart_SQLAgent", RX) Then Return
+        ' Server options (sp_configure) are the host's here, so RECONFIGURE has nothing to apply.
+        If Regex.IsMatch(st, "^reconfigure$", RX) Then Return
         Dim m = Regex.Match(st, "^use\s+" & Name & "$", RX)
         If m.Success Then
             Dim db2 = NameOf2(m, 1)
