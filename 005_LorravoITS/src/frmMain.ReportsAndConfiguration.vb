@@ -430,8 +430,8 @@ Partial Public Class frmMain
                     ",@StartCompany=@StartCompany" & _
                     ",@StopCompany=@StopCompany;"
                 da = New SqlClient.SqlDataAdapter(strSQL, cnTrucking)
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Value))
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Value))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Value.Date))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Value.Date))
                 ' Prefixing "" turns a Nothing result into an empty string before it is bound.
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartCompany", "" & cbARStartCompany.TranslatedTextForSearchStart(True)))
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopCompany", "" & cbARStopCompany.TranslatedTextForSearchStart(False)))
@@ -472,8 +472,8 @@ Partial Public Class frmMain
                     ",@StartCompany=@StartCompany" & _
                     ",@StopCompany=@StopCompany;"
                 da = New SqlClient.SqlDataAdapter(strSQL, cnTrucking)
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Value))
-                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Value))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartDate", dtpReportARAgingFromDate.Value.Date))
+                da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopDate", dtpReportARAgingToDate.Value.Date))
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StartCompany", "" & cbARStartCompany.TranslatedTextForSearchStart(True)))
                 da.SelectCommand.Parameters.Add(New SqlClient.SqlParameter("@StopCompany", "" & cbARStopCompany.TranslatedTextForSearchStart(False)))
 

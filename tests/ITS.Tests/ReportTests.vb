@@ -86,7 +86,9 @@ Public Class ReportTests
         ' Invoice 91201: 100 less 30 paid, 40 days old (31 to 60); 91202: 250, current.
         Assert.Matches("\t91201\t[^\n]*\t100.0000\t30.0000\t70.0000\t40\t0.0000\t70.0000\t0.0000\t0.0000", text)
         Assert.Matches("\t91202\t[^\n]*\t250.0000\t0.0000\t250.0000\t0\t250.0000\t0.0000\t0.0000\t0.0000", text)
-        ' The pickers' dates reach the server whatever the regional date format.
+        ' The pickers' dates reach the server whatever the regional date format, and without the time of day a
+        ' picker keeps (91201 is from 40 days ago).
+        C(f, "dtpReportARAgingFromDate").Value = Day.AddDays(-40).AddHours(12)
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
         Try
