@@ -40,7 +40,9 @@ Public Class NewTaskPanel
             Else
                 Me.Controls.Remove(p)
                 RemoveHandler p.OnButtonClick, AddressOf ButtonClicked
-                p.Dispose()
+                ' A link of this sub-panel may be the one whose click cleared the panel, so it is
+                ' disposed once that click is done.
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf p.Dispose)) Else p.Dispose()
             End If
         Next
         panels.Clear()
