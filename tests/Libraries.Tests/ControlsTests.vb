@@ -57,6 +57,26 @@ Public Class ControlsTests
         Assert.Equal(3, found)
     End Sub
 
+    ' A link whose click clears the panel it stands on, as each "<< Go back" does, ends its click as the window's
+    ' mouse message does (click, then mouse up), and is disposed after it.
+    <Fact>
+    Public Sub NewTaskPanelLinkClearsItsOwnPanel()
+        Dim tasks As New NewTaskPanel
+        Dim link = tasks.AddPanel("Results", False).AddLink("btnTaskGoBack", "<< Go back")
+        AddHandler link.Click, Sub() tasks.ClearPanel()
+        Dim f As New System.Windows.Forms.Form
+        f.Controls.Add(tasks)
+        f.Show()
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim mouse As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 20, 5, 0)
+        GetType(System.Windows.Forms.LinkLabel).GetMethod("OnMouseDown", flags).Invoke(link, {mouse})
+        GetType(System.Windows.Forms.Control).GetMethod("OnClick", flags).Invoke(link, {EventArgs.Empty})
+        GetType(System.Windows.Forms.LinkLabel).GetMethod("OnMouseUp", flags).Invoke(link, {mouse})
+        System.Windows.Forms.Application.DoEvents()
+        Assert.True(link.IsDisposed)
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub AutoFillTextBoxFindsFirstPrefixMatch()
         Dim dt As New DataTable
