@@ -150,35 +150,28 @@ BEGIN
   SELECT MAX(InvoiceNumber) INTO InvoiceNum FROM tblConfig;
 END
 GO
--- ITSDate: the text of a date picker as the reports send it (short 12/15/2026, long Tuesday, December 15, 2026 or Tuesday, 15 December 2026, ISO).
-CREATE FUNCTION ITSDate(s varchar(100)) RETURNS datetime
-  RETURN CASE WHEN s LIKE '%/%' THEN STR_TO_DATE(s, '%m/%d/%Y') WHEN s LIKE '%,%,%' THEN STR_TO_DATE(s, '%W, %M %e, %Y')
-    WHEN s LIKE '%,%' THEN STR_TO_DATE(s, '%W, %e %M %Y') ELSE CAST(s AS datetime) END
-GO
 -- Usp_Rpt_ARAging (frmMain.ReportsAndConfiguration.vb): one row per invoice dated StartDate..StopDate of the customers named StartCompany..StopCompany,
 -- with what was paid on it by StopDate (tblInvPayment payments, credits and discounts), the balance left and that balance aged at StopDate.
 -- IncludePaidInFull = 0 leaves out invoices with nothing left to pay.
-CREATE PROCEDURE Usp_Rpt_ARAging(StartDate varchar(100), StopDate varchar(100), IncludePaidInFull int, StartCompany varchar(100), StopCompany varchar(100))
+CREATE PROCEDURE Usp_Rpt_ARAging(StartDate datetime, StopDate datetime, IncludePaidInFull int, StartCompany varchar(100), StopCompany varchar(100))
 BEGIN
-  DECLARE d1 datetime DEFAULT ITSDate(StartDate);
-  DECLARE d2 datetime DEFAULT ITSDate(StopDate);
-  SELECT a.*, DATEDIFF(d2, a.InvoiceDate) AS DaysOld,
-    CASE WHEN DATEDIFF(d2, a.InvoiceDate) <= 30 THEN a.Balance ELSE 0 END AS CurrentDue,
-    CASE WHEN DATEDIFF(d2, a.InvoiceDate) BETWEEN 31 AND 60 THEN a.Balance ELSE 0 END AS Days31To60,
-    CASE WHEN DATEDIFF(d2, a.InvoiceDate) BETWEEN 61 AND 90 THEN a.Balance ELSE 0 END AS Days61To90,
-    CASE WHEN DATEDIFF(d2, a.InvoiceDate) > 90 THEN a.Balance ELSE 0 END AS Over90
+  SELECT a.*, DATEDIFF(StopDate, a.InvoiceDate) AS DaysOld,
+    CASE WHEN DATEDIFF(StopDate, a.InvoiceDate) <= 30 THEN a.Balance ELSE 0 END AS CurrentDue,
+    CASE WHEN DATEDIFF(StopDate, a.InvoiceDate) BETWEEN 31 AND 60 THEN a.Balance ELSE 0 END AS Days31To60,
+    CASE WHEN DATEDIFF(StopDate, a.InvoiceDate) BETWEEN 61 AND 90 THEN a.Balance ELSE 0 END AS Days61To90,
+    CASE WHEN DATEDIFF(StopDate, a.InvoiceDate) > 90 THEN a.Balance ELSE 0 END AS Over90
   FROM (SELECT c.Company_ID, c.Company, c.Address1, c.Address2, c.City, c.State, c.Zip, c.Phone, c.ARContact,
           i.InvoiceNum, i.InvoiceDate, i.InvoiceName, i.TotalAmount, IFNULL(p.Paid, 0) AS Paid, i.TotalAmount - IFNULL(p.Paid, 0) AS Balance
         FROM tblInvoice i JOIN tblCust c ON c.Company_ID = i.Company_ID
         LEFT JOIN (SELECT InvoiceNum, SUM(PaymentAmount + DiscountTaken) AS Paid FROM tblInvPayment
-                   WHERE PaymentDate < d2 + INTERVAL 1 DAY GROUP BY InvoiceNum) p ON p.InvoiceNum = i.InvoiceNum
-        WHERE i.InvoiceDate >= d1 AND i.InvoiceDate < d2 + INTERVAL 1 DAY AND c.Company >= StartCompany AND c.Company <= StopCompany) a
+                   WHERE PaymentDate < StopDate + INTERVAL 1 DAY GROUP BY InvoiceNum) p ON p.InvoiceNum = i.InvoiceNum
+        WHERE i.InvoiceDate >= StartDate AND i.InvoiceDate < StopDate + INTERVAL 1 DAY AND c.Company >= StartCompany AND c.Company <= StopCompany) a
   WHERE IncludePaidInFull <> 0 OR a.Balance <> 0
   ORDER BY a.Company, a.Company_ID, a.InvoiceDate, a.InvoiceNum;
 END
 GO
 -- Usp_Rpt_ARStatements: the statement of each customer lists the same open invoices, address and aging as the aging report.
-CREATE PROCEDURE Usp_Rpt_ARStatements(StartDate varchar(100), StopDate varchar(100), IncludePaidInFull int, StartCompany varchar(100), StopCompany varchar(100))
+CREATE PROCEDURE Usp_Rpt_ARStatements(StartDate datetime, StopDate datetime, IncludePaidInFull int, StartCompany varchar(100), StopCompany varchar(100))
 BEGIN
   CALL Usp_Rpt_ARAging(StartDate, StopDate, IncludePaidInFull, StartCompany, StopCompany);
 END
