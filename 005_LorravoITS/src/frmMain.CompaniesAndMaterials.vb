@@ -159,6 +159,7 @@ Partial Public Class frmMain
                 If res = MsgBoxResult.Cancel Then Return
                 If res = MsgBoxResult.Yes Then
                     SaveCompany(Nothing, Nothing)
+                    If Me.ccCustomer.HasChanges Then Return
                 End If
             End If
             Common.StartBusy()
@@ -207,6 +208,7 @@ Partial Public Class frmMain
                 If dr = MsgBoxResult.Cancel Then Return
                 If dr = MsgBoxResult.Yes Then
                     SaveCompany(Nothing, Nothing)
+                    If Me.ccCustomer.HasChanges Then Return
                 End If
             End If
 
@@ -317,16 +319,14 @@ Partial Public Class frmMain
             Dim invCount As Object
 
             ' A company must be selected; with none, reading Company_ID fails and the error is
-            ' rethrown wrapped.
+            ' shown.
             invCount = InvoiceRun(ccCustomer.SelectedObject.Company_ID, invDate, Nothing)
 
 
             MsgBox(invCount & " new invoices have been created for the tickets up to the given date.", MsgBoxStyle.Information, Nothing)
             Me.hasChanges = False
         Catch ex As Exception
-            ' Unlike the other task handlers, this one rethrows instead of showing a message, so
-            ' the caller sees the failure.
-            Throw New Exception("Error while creating new invoice", ex)
+            MsgBox("There was an error while creating new invoices.", MsgBoxStyle.Exclamation)
         End Try
     End Sub
 

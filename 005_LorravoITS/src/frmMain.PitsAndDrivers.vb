@@ -26,6 +26,7 @@ Partial Public Class frmMain
                     Exit Sub
                 ElseIf result = MsgBoxResult.Yes Then
                     SavePit(Nothing, Nothing)
+                    If CType(ccLocation.HasChanges, Boolean) Then Exit Sub
                 End If
             End If
 
@@ -72,6 +73,7 @@ Partial Public Class frmMain
                     Exit Sub
                 ElseIf result = MsgBoxResult.Yes Then
                     SavePit(Nothing, Nothing)
+                    If CType(ccLocation.HasChanges, Boolean) Then Exit Sub
                 End If
             End If
 
@@ -257,6 +259,7 @@ Partial Public Class frmMain
                     Exit Sub
                 ElseIf result = MsgBoxResult.Yes Then
                     SaveDriver(Nothing, Nothing)
+                    If CType(ccDriver.HasChanges, Boolean) Then Exit Sub
                 End If
             End If
 
@@ -314,6 +317,7 @@ Partial Public Class frmMain
                     Exit Sub
                 ElseIf result = MsgBoxResult.Yes Then
                     SaveDriver(Nothing, Nothing)
+                    If CType(ccDriver.HasChanges, Boolean) Then Exit Sub
                 End If
             End If
 

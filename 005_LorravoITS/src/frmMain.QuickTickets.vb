@@ -203,14 +203,15 @@ Partial Public Class frmMain
 
     Private Sub NewQuickTicket(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            ' After Cancel, the current ticket is kept. After Yes, the save runs first, and a new
-            ' ticket is created whatever the save outcome.
+            ' After Cancel, the current ticket is kept. After Yes, the save runs first, and a ticket
+            ' that is still unsaved is kept.
             If ccTicket.HasChanges Then
                 Dim result As MsgBoxResult = MsgBox("The changes to this ticket have not been saved.  Would you like to save them?", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel)
                 If result = MsgBoxResult.Cancel Then
                     Exit Sub
                 ElseIf result = MsgBoxResult.Yes Then
                     SaveQuickTicket(Nothing, Nothing)
+                    If ccTicket.HasChanges Then Exit Sub
                 End If
             End If
 
@@ -230,6 +231,7 @@ Partial Public Class frmMain
                     Exit Sub
                 ElseIf result = MsgBoxResult.Yes Then
                     SaveQuickTicket(Nothing, Nothing)
+                    If ccTicket.HasChanges Then Exit Sub
                 End If
             End If
 
@@ -250,6 +252,7 @@ Partial Public Class frmMain
                     Exit Sub
                 ElseIf result = MsgBoxResult.Yes Then
                     SaveQuickTicket(Nothing, Nothing)
+                    If ccTicket.HasChanges Then Exit Sub
                 End If
             End If
 

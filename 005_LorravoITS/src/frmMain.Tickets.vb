@@ -37,6 +37,7 @@ Partial Public Class frmMain
                 If Msg = MsgBoxResult.Cancel Then Return
 
                 If Msg = MsgBoxResult.Yes Then SaveTicket(Nothing, Nothing)
+                If Msg = MsgBoxResult.Yes AndAlso hasChanges Then Return
             End If
 
             'Make sure no newly added rows are hanging around in the dataset
@@ -98,6 +99,7 @@ Partial Public Class frmMain
 
                 If Msg = MsgBoxResult.Yes Then
                     SaveTicket(Nothing, Nothing)
+                    If hasChanges Then Return
                 End If
             End If
 
@@ -117,6 +119,7 @@ Partial Public Class frmMain
             daBids.Fill(newBid)
             If newBid.Rows.Count = 0 Then
                 MsgBox("This is not a valid bid number", MsgBoxStyle.Exclamation)
+                StopBusy()
                 Return
             End If
 
@@ -152,6 +155,7 @@ Partial Public Class frmMain
 
                 If Msg = MsgBoxResult.Yes Then
                     SaveTicket(Nothing, Nothing)
+                    If hasChanges Then Return
                 End If
             End If
 
@@ -330,6 +334,7 @@ Partial Public Class frmMain
                 If Msg = MsgBoxResult.Cancel Then Return
 
                 If Msg = MsgBoxResult.Yes Then SaveTicket(Nothing, Nothing)
+                If Msg = MsgBoxResult.Yes AndAlso hasChanges Then Return
             End If
 
             'Make sure no newly added rows are hanging around in the dataset
@@ -439,7 +444,8 @@ Partial Public Class frmMain
 
             'If we got a single response, go directly to the load
             If searchResults.Rows.Count = 1 Then
-                ' LoadTicket ends the busy state itself and asks about unsaved changes.
+                ' LoadTicket asks about unsaved changes and keeps its own busy state.
+                StopBusy()
                 LoadTicket(searchResults.Rows(0).Item("Ticket_ID"))
                 Exit Sub
             End If

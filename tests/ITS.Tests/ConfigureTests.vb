@@ -60,6 +60,14 @@ Public Class ConfigureTests
         Assert.Equal(40D, Db.tblCustCollection.GetByPrimaryKey(row.Company_ID).OpeningBalance)
     End Sub
 
+    ' "Create invoices to date" with no company chosen shows its message instead of failing.
+    <Fact>
+    Public Sub InvoiceRunWithNoCompanyIsReported()
+        Dim f = Screen("tpConfigCompanies")
+        C(f, "ccCustomer").SelectedObject = Nothing
+        Click("InvoiceRunByCustomer")
+    End Sub
+
     <Fact>
     Public Sub NewMaterialIsSaved()
         Dim f = Screen("tpConfigMaterials")

@@ -22,10 +22,15 @@ Module TestDb
         Return New Lorravo.ITS.ITSDB.ITSDB(cn)
     End Function
 
-    ' Closes the dialogs a step shows, as a user would, until it is disposed.
-    Function Closer() As Timer
+    ' Closes the dialogs a step shows, as a user would, until it is disposed: with the answer given, after typing
+    ' the text given into an input box.
+    Function Closer(Optional answer As DialogResult = DialogResult.Cancel, Optional text As String = "") As Timer
         Dim t As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal).ToList().ForEach(
+            Sub(f)
+                For Each box In f.Controls.OfType(Of TextBox)() : box.Text = text : Next
+                f.DialogResult = answer
+            End Sub)
         Return t
     End Function
 

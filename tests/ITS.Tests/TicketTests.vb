@@ -20,9 +20,8 @@ Public Class TicketTests
         Return Fill(db, name, n)
     End Function
 
-    Private Shared Function Fill(db As ITSDB, name As String, n As Integer) As TicketControl
-        Dim c As New TicketControl
-        c.Initialize(db)
+    Private Shared Function Fill(db As ITSDB, name As String, n As Integer, Optional c As TicketControl = Nothing) As TicketControl
+        If c Is Nothing Then c = New TicketControl : c.Initialize(db)
         c.CreateNewObject()
         Pick(c.cbCustomerName, name & " Co")
         Pick(c.cbFrom, name & " Pit")
@@ -159,8 +158,13 @@ Public Class TicketTests
 
     ' Runs a private handler of the main window as its link or key would, closing the message boxes it shows.
     Private Shared Function Run(f As frmMain, name As String, ParamArray args() As Object) As Object
-        Dim t = Closer()
-        Run = GetType(frmMain).GetMethod(name, NP).Invoke(f, args)
+        Return Answered(DialogResult.Cancel, "", f, name, args)
+    End Function
+
+    ' The same, answering its message boxes as given and typing the text into its input box.
+    Private Shared Function Answered(answer As DialogResult, text As String, f As frmMain, name As String, ParamArray args() As Object) As Object
+        Dim t = Closer(answer, text)
+        Answered = GetType(frmMain).GetMethod(name, NP).Invoke(f, args)
         t.Dispose()
     End Function
 
@@ -216,6 +220,39 @@ Public Class TicketTests
         Dim copy As Tickets.tblTicketRow = GetType(frmMain).GetField("currentTicket", NP).GetValue(f)
         Assert.Equal(t.Company_ID, copy.Company_ID)
         Assert.Equal(DataRowState.Added, copy.RowState)
+        f.Close()
+    End Sub
+
+    ' Ctrl+N on an unsaved quick ticket, answered Yes: one whose save is refused stays; one that is saved makes way.
+    <Fact>
+    Public Sub NewQuickTicketKeepsATicketItCouldNotSave()
+        Dim db = TestDb.Open()
+        NewTicket(db, "Quick kept", 9040)
+        Dim f = TestDb.ShowMain()
+        Run(f, "NewQuickTicket", Nothing, EventArgs.Empty)
+        f.ccTicket.tbTruckID.Text = "TRK9"
+        Answered(DialogResult.Yes, "", f, "NewQuickTicket", Nothing, EventArgs.Empty)
+        Assert.Equal("TRK9", f.ccTicket.tbTruckID.Text)
+        Fill(db, "Quick kept", 9041, f.ccTicket)
+        Answered(DialogResult.Yes, "", f, "NewQuickTicket", Nothing, EventArgs.Empty)
+        Assert.Equal("", f.ccTicket.tbTruckID.Text)
+        Assert.Single(db.tblTicketCollection.GetAsArray("Load_TimeTicketNum=9041", Nothing))
+        f.Close()
+    End Sub
+
+    ' The Tickets screen ends its busy cursor after a search that loads its one ticket, and after a bid number that
+    ' does not exist.
+    <Fact>
+    Public Sub TicketScreenEndsItsBusyCursor()
+        Dim db = TestDb.Open(), f As frmMain = Nothing
+        Dim t = LoadedTicket(db, "Ticket busy", f)
+        f.taskMain.Controls.Find("tbTaskSearchID", True)(0).Text = CStr(t.JobNum)
+        Cursor.Current = Cursors.Default  ' the start leaves it busy here, as nested busy steps do
+        Run(f, "SearchForTickets", Nothing, EventArgs.Empty)
+        Assert.Equal(t.Ticket_ID, CType(GetType(frmMain).GetField("currentTicket", NP).GetValue(f), Tickets.tblTicketRow).Ticket_ID)
+        Assert.NotSame(Cursors.WaitCursor, Cursor.Current)
+        Answered(DialogResult.OK, "999999", f, "NewTicketNoBid", Nothing, EventArgs.Empty)
+        Assert.NotSame(Cursors.WaitCursor, Cursor.Current)
         f.Close()
     End Sub
 
