@@ -39,16 +39,6 @@ Public Class InvoiceTests
         Return db.tblReceiptCollection.GetAsArray("Company_ID=" & c.Company_ID, "Receipt_ID DESC")(0)
     End Function
 
-    ' Answers the message boxes the code shows, as a user pressing OK.
-    Private Shared Sub PressOk()
-        Dim t As New Timer With {.Interval = 300, .Enabled = True}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.GetType().Name.Contains("MessageBox") Then f.Close() : Exit For
-                               Next
-                           End Sub
-    End Sub
-
     <Fact>
     Public Sub InvoiceRunBillsTheTicketsUpToTheDate()
         Dim c = CustomerWithTickets("Invoice run")
@@ -77,9 +67,10 @@ Public Class InvoiceTests
         InvoiceRun(c)
         Dim manual As New frmNewManualInvoice(db, c)
         Ctl(manual, "tbAmount").Value = 80
-        PressOk()
+        Dim ok = Closer()
         Run(manual, "btnApply_Click", Nothing, EventArgs.Empty)
         Dim r = PayCash(c, 300)
+        ok.Dispose()
         Assert.Equal({0D, 0}, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing).Select(Function(i) i.InvoiceBalance))
         Assert.Equal(55D, r.UnallocatedPayment)
         Assert.Equal(55D, New Customer(db, c).AvailableOverpayment)
@@ -108,8 +99,9 @@ Public Class InvoiceTests
         InvoiceRun(c)
         Dim r = PayCash(c, 100)
         Dim inv As New cInvoice(db, db.tblInvoiceCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing)(0))
-        PressOk()
+        Dim ok = Closer()
         inv.VoidInvoice()
+        ok.Dispose()
         Assert.Null(db.tblInvoiceCollection.GetByPrimaryKey(inv.InvoiceNum))
         Assert.All(db.tblTicketCollection.GetAsArray("Company_ID=" & c.Company_ID, Nothing), Sub(t) Assert.False(t.Invoiced Or t.InvoiceNum <> 0))
         Assert.Equal(100D, db.tblReceiptCollection.GetByPrimaryKey(r.Receipt_ID).UnallocatedPayment)
